@@ -1,0 +1,36 @@
+using System.Threading;
+using System.Windows.Forms;
+using System.Xml.Serialization;
+
+
+
+using System.Security.Permissions;
+
+
+
+
+namespace PriviZo.Functions.Restore
+{
+	internal partial class BackupManager
+	{
+		private static BackupManager backupManager;
+
+		public System.Windows.Forms.Timer DealTimer;
+
+		private object backupLock;
+
+		public string LastBackupPath;
+
+		private static readonly object lockManage;
+
+		/// <summary>
+		/// The static constructor runs PriviZo.Startup before old_acctor_mc, so any static
+		/// initialisation done there happens after startup has completed.
+		/// </summary>
+		static BackupManager()
+		{
+			PriviZo.Startup();
+			old_acctor_mc();
+		}
+	}
+}

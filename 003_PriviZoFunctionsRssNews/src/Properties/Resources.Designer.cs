@@ -1,0 +1,148 @@
+#pragma warning disable 1591
+
+namespace PriviZo.Functions.RssNews.Properties {
+    /// <summary>
+    ///   一个强类型的资源类，用于查找本地化的字符串等。
+    /// </summary>
+    // 此类是由 StronglyTypedResourceBuilder
+    // 类通过类似于 ResGen 或 Visual Studio 的工具自动生成的。
+    // 若要添加或移除成员，请编辑 .ResX 文件，然后重新运行 ResGen
+    // (以 /str 作为命令选项)，或重新生成 VS 项目。
+    [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "2.0.0.0")]
+    [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+    [global::System.Runtime.CompilerServices.CompilerGeneratedAttribute()]
+    internal class Resources {
+        
+        private static global::System.Resources.ResourceManager resourceMan;
+        
+        private static global::System.Globalization.CultureInfo resourceCulture;
+        
+        [global::System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")]
+        internal Resources() {
+        }
+        
+        /// <summary>
+        ///   返回此类使用的缓存的 ResourceManager 实例。
+        /// </summary>
+        [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
+        internal static global::System.Resources.ResourceManager ResourceManager {
+            get;
+        }
+        
+        /// <summary>
+        ///   使用此强类型资源类，为所有资源查找
+        ///   重写当前线程的 CurrentUICulture 属性。
+        /// </summary>
+        [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
+        internal static global::System.Globalization.CultureInfo Culture {
+            get {
+                return resourceCulture;
+            }
+            set {
+                resourceCulture = value;
+            }
+        }
+        
+        internal static System.Drawing.Bitmap background_black {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap background_empty {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap background_white {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap background_white2 {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap BottomPanel_Background {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap btn {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap btn_d {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap btn_h {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button1 {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button1_d {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button1_h {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button2 {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button2_d {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap button2_h {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap close {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap close_d {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap close_h {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap icon_RssNews {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap Item_Selected {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap minimize {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap minimize_d {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap minimize_h {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap SelectAll {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap SelectInv {
+            get;
+        }
+        
+        internal static System.Drawing.Bitmap SelectNone {
+            get;
+        }
+    }
+}
+
+#pragma warning restore 1591

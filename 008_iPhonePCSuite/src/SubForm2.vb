@@ -1,0 +1,3 @@
+Partial Public Class SubForm2
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class SubForm3
+
+End Class

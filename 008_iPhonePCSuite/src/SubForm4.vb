@@ -1,0 +1,3 @@
+Partial Public Class SubForm4
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class SubForm5
+
+End Class

@@ -1,0 +1,28 @@
+using System.IO;
+
+namespace PriviZo.Mobile.iPhone
+{
+    internal class EndianBinaryWriter : BinaryWriter
+    {
+        private bool isbe = false;
+        public EndianBinaryWriter(Stream stream, bool isbe)
+            : base(stream)
+        {
+            this.isbe = isbe;
+        }
+
+        /// <summary>
+        /// Unsigned values go through the signed overloads with the same bits, so overriding those
+        /// also covers uint and ushort.
+        /// </summary>
+        public override void Write(uint val)
+        {
+            this.Write((int)val);
+        }
+
+        public override void Write(ushort val)
+        {
+            this.Write((short)val);
+        }
+    }
+}

@@ -1,0 +1,9 @@
+namespace PriviZo.Mobile.iPhone
+{
+	/// <summary>
+	/// This class has no members here.
+	/// </summary>
+	public static class RestoreManager
+	{
+	}
+}

@@ -1,0 +1,58 @@
+Imports PriviZo.SDK.ExtensionMethods
+Imports PriviZo.SDK.Utility.WinAPI._IO
+Imports PriviZo.SDK.Utility.WinAPI
+
+Public Module Folder
+
+#Region "Folders and Files"
+    ''' <summary>
+    ''' Runs once, before any member of this module is first used, and is the only place the
+    ''' ReadOnly paths can be assigned. The order matters because later paths read ones set earlier.
+    ''' </summary>
+    Sub New()
+        AppFolder = Application.StartupPath
+        InternetFolder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), CodeName & "\")
+        MobileFolder = IO.Path.Combine(AppFolder, "Mobiles\")
+        ' Must stay after the MobileFolder assignment, as must the Backup, Snap and System paths
+        ' below.
+        DownloadPkg = IO.Path.Combine(Folder.MobileFolder, "downloads.pkg")
+        DataFolder = IO.Path.Combine(AppFolder, "Data\")
+        BackupFolder = IO.Path.Combine(Folder.MobileFolder, "Backup\")
+        ScreenSnapFolder = IO.Path.Combine(Folder.MobileFolder, "Snap\")
+        iPhoneIconsFolder = IO.Path.Combine(Folder.MobileFolder, "System\")
+        PcSuiteFolder = IO.Path.Combine(AppFolder, "PcSuite\")
+        TempFolder = IO.Path.Combine(IO.Path.GetTempPath(), CodeName & "\")
+
+        UpdaterApp = IO.Path.Combine(Folder.AppFolder, "Updater.exe")
+        NewUpdaterApp = IO.Path.Combine(Folder.AppFolder, "NewUpdater.zip")
+
+        NetworkErrorHtml = IO.Path.Combine(Folder.DataFolder, "no-internet.html")
+        ' A config file in the temp folder takes priority over the one next to the application.
+        ' This needs TempFolder to be assigned first.
+        IF IsFileExist(IO.Path.Combine(Folder.TempFolder, ApplicationFile)) Then ConfigIniFile = IO.Path.Combine(Folder.TempFolder, ApplicationFile) Else ConfigIniFile = IO.Path.Combine(Folder.AppFolder, ApplicationFile)
+
+        DllsFolder = IO.Path.Combine(Folder.AppFolder, "dll\")
+    End Sub
+    Public ReadOnly AppFolder As String ' Application Folder
+    Public ReadOnly MobileFolder As String
+    Public ReadOnly DownloadPkg As String '-> downloads.pkg
+    Public ReadOnly DataFolder As String
+
+    Public ReadOnly BackupFolder As String
+    Public ReadOnly ScreenSnapFolder As String
+    Public ReadOnly iPhoneIconsFolder As String
+
+    Public ReadOnly PcSuiteFolder As String
+    Public ReadOnly TempFolder As String
+
+    Public ReadOnly UpdaterApp As String
+    Public ReadOnly NewUpdaterApp As String
+    Public ReadOnly DllsFolder As String
+
+    Public ReadOnly NetworkErrorHtml As String
+    Public ReadOnly ConfigIniFile As String
+
+#End Region
+
+
+End Module

@@ -1,0 +1,4 @@
+Imports System.Drawing.Imaging
+
+Public Class GraphicSupport
+End Class

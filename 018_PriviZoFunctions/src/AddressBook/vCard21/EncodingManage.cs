@@ -1,0 +1,14 @@
+namespace PriviZo.Functions.AddressBook.vCard21
+{
+    /// <summary>
+    /// Holds no members; the constructor does nothing.
+    /// </summary>
+    public class EncodingManage
+    {
+        public EncodingManage()
+        {
+
+        }
+
+    }
+}

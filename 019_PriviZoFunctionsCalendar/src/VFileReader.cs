@@ -1,0 +1,11 @@
+using System.Globalization;
+
+namespace PriviZo.Functions.Calendar
+{
+    /// <summary>
+    /// Declares no members, so instances carry no state.
+    /// </summary>
+    public class VFileReader
+    {
+    }
+}

@@ -1,0 +1,24 @@
+namespace PriviZo.Functions.Photos
+{
+    using PriviZo;
+    using ndTools;
+    using ndUtility;
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Timers;
+    using System.Windows.Forms;
+
+    public partial class ImageViewControl : UserControl
+    {
+        public event SelectedIndexChangedHandler SelectedIndexChanged;
+
+        public event UpdateListViewItemImageHandler UpdateListViewItemImage;
+
+        /// <summary>
+        /// Left empty, so an asynchronous call that ends here does nothing with its result.
+        /// </summary>
+        public void AfterMutilParams(IAsyncResult result)
+        {
+        }
+    }
+}

@@ -1,0 +1,7 @@
+using System.Drawing.Imaging;
+
+/// <summary>
+/// This class has no members.
+/// </summary>
+internal class ListviewOperation
+{}
