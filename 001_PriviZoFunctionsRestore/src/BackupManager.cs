@@ -21,16 +21,6 @@ namespace PriviZo.Functions.Restore
 
 		public string LastBackupPath;
 
-		private static readonly object lockManage;
-
-		/// <summary>
-		/// The static constructor runs PriviZo.Startup before old_acctor_mc, so any static
-		/// initialisation done there happens after startup has completed.
-		/// </summary>
-		static BackupManager()
-		{
-			PriviZo.Startup();
-			old_acctor_mc();
-		}
+		private static readonly object lockManage = new object();
 	}
 }

@@ -11,4 +11,9 @@ Imports System.Reflection
 ''' </summary>
 Module PublicModule
 
+    Public Sub Main()
+        Application.EnableVisualStyles()
+        Application.Run(New SubForm2())
+    End Sub
+
 End Module

@@ -1,7 +1,6 @@
 #region
 
 using System.Timers;
-using PriviZo.Utility;
 
 #endregion
 

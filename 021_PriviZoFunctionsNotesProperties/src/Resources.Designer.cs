@@ -13,7 +13,12 @@ namespace PriviZo.Functions.Notes.Properties {
         
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
         internal static global::System.Resources.ResourceManager ResourceManager {
-            get;
+            get {
+                if (object.ReferenceEquals(resourceMan, null)) {
+                    resourceMan = new global::System.Resources.ResourceManager("PriviZo.Functions.Notes.Properties.Resources", typeof(Resources).Assembly);
+                }
+                return resourceMan;
+            }
         }
         
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
@@ -136,10 +141,6 @@ namespace PriviZo.Functions.Notes.Properties {
         
         internal static System.Drawing.Bitmap StatusBar_Background1 {
             get;
-        }
-        
-        static Resources() {
-            PriviZo.Startup();
         }
     }
 }

@@ -1,4 +1,3 @@
-using PriviZo.Functions.Wallpaper;
 using System.Collections;
 
 namespace PriviZo.Functions.Rings
