@@ -8,10 +8,13 @@ Public Class SuiteStartTests
             Sub()
                 AddHandler Application.Idle,
                     Sub()
-                        If shown Is Nothing AndAlso Application.OpenForms.Count > 0 Then
-                            shown = Application.OpenForms(0).GetType().Name
-                            Application.OpenForms(0).Close()
-                        End If
+                        For Each form As Form In Application.OpenForms
+                            If TypeOf form Is iPhone_PC_Suite.SubFormBase AndAlso shown Is Nothing Then
+                                shown = form.GetType().Name
+                                form.Close()
+                                Exit For
+                            End If
+                        Next
                     End Sub
                 main.Invoke(Nothing, Nothing)
             End Sub)
