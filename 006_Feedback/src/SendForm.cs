@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Configuration;
 using System.Data;
 using System.Diagnostics;
 using System.Drawing;
@@ -1069,8 +1070,9 @@ namespace Feedback
 				// The form is disabled during the synchronous send so it cannot be clicked twice.
 				// The finally block always re-enables it.
 				base.Enabled = false;
-				string host = "smtp.sina.com";
-				SmtpClient smtpClient = new SmtpClient(host);
+				// The mail host is a setting (appSettings SmtpHost, SmtpPort); the code's host is the default.
+				string host = ConfigurationManager.AppSettings["SmtpHost"] ?? "smtp.sina.com";
+				SmtpClient smtpClient = new SmtpClient(host, int.Parse(ConfigurationManager.AppSettings["SmtpPort"] ?? "25"));
 				try
 				{
 					this.diagnoseInfo.UserWriteInfo = this.BuildUserWriteInfo();
@@ -1104,6 +1106,7 @@ namespace Feedback
 					{
 						waitForm.Text = Language.GetString("Form.Title.Sendsuccess");
 						waitForm.StatusText = Language.GetString("Label.Status.Success");
+						this.btnSend.Enabled = false;
 					}
 				}
 				finally
@@ -1196,7 +1199,14 @@ namespace Feedback
 
 		private void llbl_ask_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e)
 		{
-			Process.Start("http://helps.example");
+			// Where the system has no handler for the address (as under Mono), the link does nothing.
+			try
+			{
+				Process.Start("http://helps.example");
+			}
+			catch (Win32Exception)
+			{
+			}
 		}
 
 		private void txtCustomDate_TextChanged(object sender, EventArgs e)
