@@ -15,7 +15,11 @@ namespace P2PDownload
     {
         #region 变量
         private string _seedPath = string.Empty;
-        private string _serverUrl = "down.p2pserver.example";
+        /// <summary>
+        /// The engine's server: the environment variable P2P_SERVER points it elsewhere, such as at
+        /// this machine.
+        /// </summary>
+        private string _serverUrl = Environment.GetEnvironmentVariable("P2P_SERVER") ?? "down.p2pserver.example";
         //端口
         private const int ClientPort = 8910;
         private const string P2pExt = ".tq.dat";
@@ -241,6 +245,9 @@ namespace P2PDownload
         /// </summary>
         public void DisposeP2p()
         {
+            // Cleared first, so that a later InitP2p runs the engine setup again and the tasks
+            // stopped here start no queued task.
+            _init = false;
             try
             {
                 // Only tasks that are downloading need a native stop, since Stop returns early for
@@ -267,8 +274,6 @@ namespace P2PDownload
             {
                 _msg.Close();
             }
-            // Cleared so that a later InitP2p runs the engine setup again.
-            _init = false;
         }
 
         /// <summary>
@@ -314,8 +319,9 @@ namespace P2PDownload
             try
             {
                 // The order is stop, then stop seeding, then delete, because the engine may still
-                // hold the file open. The task stays in _p2pList after this.
+                // hold the file open. The task leaves _p2pList, so a queued one never starts.
                 Stop(id);
+                _p2pList.Remove(id);
                 this.StopSeed(info);
                 DeleteFile(info);
             }
@@ -345,11 +351,10 @@ namespace P2PDownload
 
             //处理进度
             //对事件处理
-            if (info != null)
+            // A message that arrives after the task has finished, paused or failed is late and is
+            // dropped, so it cannot set the task back to downloading.
+            if (info != null && info.State == DownloaderState.Downloading)
             {
-                // Every progress message marks the task as downloading, which affects the
-                // concurrency count.
-                info.State = DownloaderState.Downloading;
                 DownloadProgressEventArgs e = new DownloadProgressEventArgs(info);
                 e.ID = info.ID;
                 e.Hour = downLoadInfo.nHour;
@@ -573,6 +578,10 @@ namespace P2PDownload
         /// </summary>
         private void DoAssignP2pList()
         {
+            if (!_init)
+            {
+                return;
+            }
             int downloadngCount = 0;
             P2pTaskInfo newInfo = null;           
             foreach (KeyValuePair<int, P2pTaskInfo> kv in _p2pList)
@@ -618,7 +627,12 @@ namespace P2PDownload
             }
             finally
             {
-                DoDownloadComplete(info, result);
+                // A stopped download was completed by Stop already; the engine's late e_stop is
+                // dropped, so it cannot pause the task again after it was resumed or queued.
+                if (result != (int)E_DOWN_RESULT.e_stop)
+                {
+                    DoDownloadComplete(info, result);
+                }
             }
             
         }
@@ -644,7 +658,10 @@ namespace P2PDownload
             };
             bw.RunWorkerCompleted += (sender, e) =>
             {
-                DoDownloadComplete(info, result);
+                if (result != (int)E_DOWN_RESULT.e_stop)
+                {
+                    DoDownloadComplete(info, result);
+                }
             };
             bw.RunWorkerAsync();
         }

@@ -146,8 +146,8 @@ namespace P2PDownload
 
             for (int i = 0; i < nlength; i++)
             {
-                // Row i starts after the 4-byte count. ToInt32 assumes a 32-bit address space.
-                IntPtr ptrRow = new IntPtr(buffer.ToInt32() + 4 + i * EntrySize);
+                // Row i starts after the 4-byte count.
+                IntPtr ptrRow = new IntPtr(buffer.ToInt64() + 4 + i * EntrySize);
 
                 MIB_TCPROW OneTCpTable;
 
@@ -209,7 +209,7 @@ namespace P2PDownload
 
                 for (int i = 0; i < nlength; i++)
                 {
-                    IntPtr ptrRow = new IntPtr(buffer.ToInt32() + 4 + i * EntrySize);
+                    IntPtr ptrRow = new IntPtr(buffer.ToInt64() + 4 + i * EntrySize);
 
                     MIB_TCPROW row;
 

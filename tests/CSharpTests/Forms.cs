@@ -20,11 +20,11 @@ namespace CSharpTests
             owner.GetType().GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(owner, args);
         }
 
-        /// <summary>Pumps messages until the condition holds or 15 seconds pass.</summary>
-        public static bool WaitFor(Func<bool> done)
+        /// <summary>Pumps messages until the condition holds or the time (15 seconds) is up.</summary>
+        public static bool WaitFor(Func<bool> done, int milliseconds = 15000)
         {
             Stopwatch clock = Stopwatch.StartNew();
-            while (!done() && clock.ElapsedMilliseconds < 15000)
+            while (!done() && clock.ElapsedMilliseconds < milliseconds)
             {
                 Application.DoEvents();
                 Thread.Sleep(20);

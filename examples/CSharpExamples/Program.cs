@@ -1,0 +1,20 @@
+using System;
+
+namespace CSharpExamples
+{
+    static class Program
+    {
+        [STAThread]
+        static int Main(string[] args)
+        {
+            switch (args.Length > 0 ? args[0] : "")
+            {
+                case "p2p":
+                    return P2PExample.Run(args[1], args[2], args[3]);
+                default:
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...]");
+                    return 1;
+            }
+        }
+    }
+}
