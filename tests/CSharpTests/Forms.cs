@@ -5,6 +5,9 @@ using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 
+// The tests share the windows' message loop and the environment: they run one at a time.
+[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
+
 namespace CSharpTests
 {
     /// <summary>Reaches into forms as a user would: their controls, their handlers and their dialogs.</summary>
