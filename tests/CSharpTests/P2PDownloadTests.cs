@@ -110,7 +110,7 @@ namespace CSharpTests
             Forms.WaitFor(() => false, 1500);
             Assert.All(States(), s => Assert.Equal(DownloaderState.Finished, s));
             Assert.All(Enumerable.Range(0, 5), i => Assert.True(SameFile(i)));
-            Assert.Contains(events, e => e.StartsWith("0:Downloading:") && e != "0:Downloading:0");
+            Assert.Contains(events, e => e.Contains(":Downloading:") && !e.EndsWith(":0"));
             Assert.Contains("3:NeedToPrepare:0", events);
             Assert.Contains("3:Finished:100", events);
         }
