@@ -51,6 +51,28 @@ Public Module Folder
 
     Public ReadOnly NetworkErrorHtml As String
     Public ReadOnly ConfigIniFile As String
+    Public ReadOnly InternetFolder As String
+
+    ''' <summary>The suite's code name: its folder under the machine's application data and temp folders.</summary>
+    Public Const CodeName As String = "PriviZo"
+    ''' <summary>The name of the suite's settings file.</summary>
+    Public Const ApplicationFile As String = "Settings.ini"
+
+    Public Function IsFileExist(ByVal file As String) As Boolean
+        Return IO.File.Exists(file)
+    End Function
+
+    ''' <summary>
+    ''' Makes the folder and those above it where they are missing; False when it can't be made.
+    ''' </summary>
+    Public Function CheckFolder(ByVal path As String) As Boolean
+        Try
+            IO.Directory.CreateDirectory(path)
+            Return IO.Directory.Exists(path)
+        Catch
+            Return False
+        End Try
+    End Function
 
 #End Region
 

@@ -155,7 +155,7 @@ Public Class plistNode
 End Class
 
 
-Public Class plistSeek
+Partial Public Class plistSeek
     Public Sub New(ByVal value As String)
         m_Memo = value
     End Sub
