@@ -17,4 +17,22 @@ Partial Friend Class ndArraySubsetEnumerator
         m_current = -1
     End Sub
 
+    ''' <summary>
+    ''' Steps over the first count items of the array only.
+    ''' </summary>
+    Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+        If m_current < m_total - 1 Then
+            m_current += 1
+            Return True
+        End If
+        Return False
+    End Function
+
+    Public ReadOnly Property Current() As Object Implements IEnumerator.Current
+        Get
+            If m_current < 0 OrElse m_current >= m_total Then Throw New InvalidOperationException()
+            Return m_array(m_current)
+        End Get
+    End Property
+
 End Class

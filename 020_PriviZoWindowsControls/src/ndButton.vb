@@ -217,6 +217,21 @@ Public Class ndButton
     ''' <remarks></remarks>
     Public Property ndShowToolTipOnButton As Boolean
 
+    ''' <summary>
+    ''' Whether the button shows.
+    ''' </summary>
+    <Category("PriviZo 属性")>
+    Public Property ndVisible As Boolean
+        Get
+            Return m_ndVisible
+        End Get
+        Set(value As Boolean)
+            m_ndVisible = value
+            Visible = value
+        End Set
+    End Property
+    Private m_ndVisible As Boolean = True
+
     '重绘背景
     Private Const WS_EX_TRANSPARENT = &H20
     ''' <summary>

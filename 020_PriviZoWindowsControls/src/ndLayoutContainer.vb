@@ -4,7 +4,7 @@ Imports System.Drawing.Drawing2D
 ''' ParentControlDesigner lets controls be dropped onto the container at design time.
 ''' </summary>
 <Designer(GetType(ndLayoutContainerDesigner))>
-Public Class ndLayoutContainer
+Partial Public Class ndLayoutContainer
 
 
 #Region "Button设定"

@@ -1,6 +1,6 @@
 Imports ndTools, ndFunctions
 
-Public Class ndPictureItem
+Partial Public Class ndPictureItem
     Private m_isOnFocus As Boolean = False
 
     ' Events

@@ -8,8 +8,7 @@ Partial Public Class ndProgressBar
 
     Private components As Container = Nothing
     ''' <summary>
-    ''' Value, Minimum and Maximum are exposed read-only, so these fields change only from
-    ''' inside the class. The starting range is 0 to 100.
+    ''' Value stays within Minimum and Maximum. The starting range is 0 to 100.
     ''' </summary>
     Private mValue As Long = 0
     Private mMaxValue As Long = 100
@@ -61,26 +60,43 @@ Partial Public Class ndProgressBar
     <Category("ProgressBar")> _
     <Description("当前进度值.")> _
     <DefaultValue(0)> _
-    public ReadOnly Property  Value() As Long
+    public Property  Value() As Long
         Get
             Return Me.mValue
         End Get
+        Set(ByVal value As Long)
+            Me.mValue = Math.Min(Math.Max(value, Me.mMinValue), Me.mMaxValue)
+            Me.Refresh()
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Set
     End Property
     <Category("ProgressBar")> _
     <Description("最大值.")> _
     <DefaultValue(100)> _
-    public ReadOnly Property  Maximum() As Long
+    public Property  Maximum() As Long
         Get
             Return Me.mMaxValue
         End Get
+        Set(ByVal value As Long)
+            Me.mMaxValue = value
+            If Me.mMinValue > value Then Me.mMinValue = value
+            RaiseEvent MaxChanged(Me, EventArgs.Empty)
+            If Me.mValue > value Then Me.Value = value Else Me.Refresh()
+        End Set
     End Property
     <Category("ProgressBar")> _
     <Description("最小值.")> _
     <DefaultValue(0)> _
-    public ReadOnly Property  Minimum() As Long
+    public Property  Minimum() As Long
         Get
             Return Me.mMinValue
         End Get
+        Set(ByVal value As Long)
+            Me.mMinValue = value
+            If Me.mMaxValue < value Then Me.mMaxValue = value
+            RaiseEvent MinChanged(Me, EventArgs.Empty)
+            If Me.mValue < value Then Me.Value = value Else Me.Refresh()
+        End Set
     End Property
     <Category("ProgressBar")> _
     <Description("状态信息.")> _

@@ -4,7 +4,7 @@ Imports ndFunctions
 ''' SearchText有值的时候，SearchTipText不显示
 ''' SearchText=Nothing&SearchTipText有值的时候，文本框为空+TipText设置的文本
 ''' </summary>
-<System.ComponentModel.DefaultEvent("TextChangedByTimer")> Public Class ndSearch
+<System.ComponentModel.DefaultEvent("TextChangedByTimer")> Partial Public Class ndSearch
 #Region "成员"
     Public Event SearchTypeClick(ByVal sender As System.Object, ByVal e As searchtype)
     Public Event TextChangedByTimer(ByVal sender As System.Object, ByVal e As System.EventArgs)

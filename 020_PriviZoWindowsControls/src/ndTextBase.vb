@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 ''' most text properties and methods below forward straight to m_TextBox, so the text lives in
 ''' m_TextBox, not in the UserControl.
 ''' </summary>
-Public Class ndTextBase
+Partial Public Class ndTextBase
 
     Public Sub New()
         InitializeComponent()

@@ -5,7 +5,7 @@ Imports PriviZo.Windows.Controls.Utility
 ''' Numeric entry box built on ndTextBase; input and display are steered by the decimal count,
 ''' thousands separator, rounding, negative sign and length settings below.
 ''' </summary>
-Public Class ndTextn : Inherits ndTextBase
+Partial Public Class ndTextn : Inherits ndTextBase
 
 #Region "内部宣告"
     ''' <summary>
@@ -124,6 +124,13 @@ Public Class ndTextn : Inherits ndTextBase
     ''' <remarks>需重新设置各栏位TextBind属性值</remarks>
     <Category("PriviZo 属性"), DefaultValue(2), Description("小数位数。")>
     Property ndDecimalCount As Integer
+        Get
+            Return m_DecCount
+        End Get
+        Set(ByVal value As Integer)
+            m_DecCount = value
+        End Set
+    End Property
 
     <Category("PriviZo 属性"), Description("取得焦点时是否选取全部内容")>
     WriteOnly Property ndSelMark As Boolean
@@ -166,9 +173,17 @@ Public Class ndTextn : Inherits ndTextBase
     End Property
 
     ''' <summary>
-    ''' Auto-property with its own backing field; it is not tied to m_TextBind.
+    ''' The number in the box; setting it shows it formatted.
     ''' </summary>
     Property ndTextBind As Object
+        Get
+            Return m_TextBind
+        End Get
+        Set(ByVal value As Object)
+            m_TextBind = CDbl(value)
+            m_TextBox.Text = FormatNumber(m_TextBind)
+        End Set
+    End Property
 
 
     ''' <summary>

@@ -22,8 +22,10 @@ Module Program
                     shortcut.SetDefaultIcon()
                     Console.WriteLine("IconLocation: " & shortcut.IconLocation)
                 End Using
+            Case "controls"
+                ControlsExample.Run()
             Case Else
-                Console.WriteLine("Examples: folders | http | plist FILE | url LINK | shortcut")
+                Console.WriteLine("Examples: folders | http | plist FILE | url LINK | shortcut | controls")
                 Return 1
         End Select
         Return 0
