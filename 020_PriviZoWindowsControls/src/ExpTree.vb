@@ -130,10 +130,13 @@ Public Property ShowRootLines() As Boolean
 DefaultValue(StartDir.Desktop), _
 Description("Sets the Initial Directory of the Tree"), _
 Category("Options")> _
-Public ReadOnly Property StartUpDirectory() As StartDir
+Public Property StartUpDirectory() As StartDir
     Get
         Return m_StartUpDirectory
     End Get
+    Set(ByVal Value As StartDir)
+        If Value <> m_StartUpDirectory Then RaiseEvent StartUpDirectoryChanged(Value)
+    End Set
 End Property
 
 #End Region

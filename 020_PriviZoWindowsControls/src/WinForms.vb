@@ -1,4 +1,4 @@
-Public Class TabPanel
+Partial Public Class TabPanel
     Inherits Panel
 
     Private m_TabBar As TabBar = Nothing
@@ -89,7 +89,7 @@ Partial Public Class TabPanelPageCollection
 
 End Class
 
-Public Class TabPanelPage
+Partial Public Class TabPanelPage
 
     Private m_strTitle As String = ""
     Private m_objCtrl As Object = Nothing

@@ -33,6 +33,28 @@ Imports System.ComponentModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Adds the node under the owner, in the owner's tree view; its check is reported by
+    ''' CheckedChanged.
+    ''' </summary>
+    Public Function Add(ByVal node As ndTreeNode) As Integer
+        node.m_treeView = owner.m_treeView
+        node.m_parent = owner
+        node.m_index = List.Count
+        AddHandler node.CheckedChanged, Sub() RaiseEvent CheckedChanged(node)
+        List.Add(node)
+        If owner.m_treeView IsNot Nothing Then owner.m_treeView.RefreshUI()
+        Return node.m_index
+    End Function
+
+    Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+        If owner.m_treeView IsNot Nothing Then owner.m_treeView.RefreshUI()
+    End Sub
+
+    Protected Overrides Sub OnClearComplete()
+        If owner.m_treeView IsNot Nothing Then owner.m_treeView.RefreshUI()
+    End Sub
+
     Default Public Overridable ReadOnly Property Item(ByVal key As String) As ndTreeNode
         Get
             ' A linear scan returns the first node whose Name matches, or Nothing if none does.

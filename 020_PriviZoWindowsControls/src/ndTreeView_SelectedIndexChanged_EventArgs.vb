@@ -27,9 +27,12 @@ Public Class ndTreeView_SelectedIndexChanged_EventArgs
     End Property
 
     ''' <summary>
-    ''' Handlers can set Cancel but cannot read it back through this class.
+    ''' A handler sets Cancel to keep the node chosen before.
     ''' </summary>
-    Public WriteOnly Property Cancel() As Boolean
+    Public Property Cancel() As Boolean
+        Get
+            Return m_cancel
+        End Get
         Set(ByVal value As Boolean)
             m_cancel = value
         End Set

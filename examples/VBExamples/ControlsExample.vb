@@ -1,8 +1,9 @@
 Imports PriviZo.Windows.Controls
 
 ''' <summary>
-''' A form with the suite's text, number, search, layout, progress and picture controls; each
-''' event they raise is printed.
+''' A form with the suite's text, number, search, layout, progress and picture controls, and in
+''' the layout's panels a tree view, a tab panel and a folder tree (opened at the application data
+''' folder, XDG_CONFIG_HOME); each event they raise is printed.
 ''' </summary>
 Module ControlsExample
 
@@ -27,6 +28,23 @@ Module ControlsExample
                                          End Sub
         AddHandler layout.InfoPanelVisibleChanged, Sub(s, e) Console.WriteLine("ndLayoutContainer: info panel visible " & e.Visible)
         layout.ndStatusLeft = "Ready"
+        Dim tree As New ndTreeView() With {.Dock = DockStyle.Fill}
+        Dim group As New ndTreeNode("Phone", True)
+        tree.Nodes.Add(group)
+        For Each name As String In {"Contacts", "Messages", "Calendar"}
+            group.ChildNodes.Add(New ndTreeNode(name, name))
+        Next
+        AddHandler tree.SelectedIndexChanged, Sub(s, e) Console.WriteLine("ndTreeView: SelectedIndexChanged " & e.Node.Text)
+        layout.Panel1.Controls.Add(tree)
+        Dim tabs As New TabPanel() With {.Dock = DockStyle.Fill}
+        AddHandler tabs.SelectedPageChanged, Sub() Console.WriteLine("TabPanel: SelectedPageChanged " & tabs.SelectedIndex)
+        layout.Panel2.Controls.Add(tabs)
+        tabs.Pages.Add(New TabPanelPage(New TextBox() With {.Multiline = True, .Text = "First page"}, "Notes"))
+        tabs.Pages.Add(New TabPanelPage(New Form() With {.BackColor = Color.LightYellow}, "A form"))
+        Dim folders As New ExpTree() With {.Dock = DockStyle.Fill}
+        AddHandler folders.ExpTreeNodeSelected, Sub(items, sender) Console.WriteLine("ExpTree: selected " & CType(items(0), CShItem).Path)
+        folders.StartUpDirectory = ExpTree.StartDir.ApplicatationData
+        layout.Panel3.Controls.Add(folders)
         form.Controls.AddRange(New Control() {text, number, search, progress, picture, layout})
         Application.Run(form)
     End Sub
