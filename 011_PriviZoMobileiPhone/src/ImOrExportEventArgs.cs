@@ -1,7 +1,6 @@
 #region Using Statements in Form1
 
 using System;
-using PriviZo.Mobile.iApplication;
 
 #endregion
 

@@ -38,6 +38,15 @@ namespace nd.SDT
             return true;
         }
 
+        /// <summary>Copies a file of the phone to a local file; false where the phone has no such file.</summary>
+        public bool DownloadFile(string phonePath, string localFile)
+        {
+            string local = PhoneFolder.Map(phonePath);
+            if (!File.Exists(local)) return false;
+            File.Copy(local, localFile, true);
+            return true;
+        }
+
         public bool DeleteFile(string phonePath)
         {
             string local = PhoneFolder.Map(phonePath);
