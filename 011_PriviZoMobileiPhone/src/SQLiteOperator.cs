@@ -2,7 +2,6 @@
 using System;
 using System.Data;
 using System.Collections.Generic;
-using PriviZo.Mobile.ndSQLite;
 using System.Data.SQLite;
 #endregion
 namespace PriviZo.Mobile.iPhone

@@ -68,7 +68,7 @@ namespace PriviZo.Mobile.iPhone
         /// read(x).
         /// </summary>
         [SQLiteFunction(Name = "read", FuncType = FunctionType.Scalar, Arguments = 1)]
-        class Read : SQLiteFunction
+        partial class Read : SQLiteFunction
         {
         }
 

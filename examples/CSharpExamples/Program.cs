@@ -9,12 +9,14 @@ namespace CSharpExamples
         {
             switch (args.Length > 0 ? args[0] : "")
             {
+                case "phone":
+                    return PhoneDataExample.Run(DateTime.Parse(args[1]));
                 case "contacts":
                     return ContactsExample.Run();
                 case "p2p":
                     return P2PExample.Run(args[1], args[2], args[3]);
                 default:
-                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts (with PHONE_ROOT)");
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT)");
                     return 1;
             }
         }
