@@ -1,3 +1,5 @@
+using PriviZo.Functions.Rings;
+
 namespace PriviZo.Functions.Clock.Properties {
     
     
@@ -6,10 +8,6 @@ namespace PriviZo.Functions.Clock.Properties {
     [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "2.0.0.0")]
     internal class Resources {
         
-        /// <summary>
-        /// Never assigned in the code shown; the ResourceManager property below is an auto-property
-        /// and does not read this field.
-        /// </summary>
         private static global::System.Resources.ResourceManager resourceMan;
         
         /// <summary>
@@ -26,7 +24,12 @@ namespace PriviZo.Functions.Clock.Properties {
         /// </summary>
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
         internal static global::System.Resources.ResourceManager ResourceManager {
-            get;
+            get {
+                if (object.ReferenceEquals(resourceMan, null)) {
+                    resourceMan = new global::System.Resources.ResourceManager("PriviZo.Functions.Clock.Properties.Resources", typeof(Resources).Assembly);
+                }
+                return resourceMan;
+            }
         }
         
         /// <summary>
@@ -44,88 +47,83 @@ namespace PriviZo.Functions.Clock.Properties {
         }
 
         internal static System.Drawing.Bitmap background_black {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_black", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap background_empty {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_empty", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap background_white {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_white", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap BottomPanel_Background {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("BottomPanel_Background", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap btn {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap btn_d {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn_d", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap btn_h {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn_h", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button1 {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button1_d {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1_d", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button1_h {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1_h", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button2 {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button2_d {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2_d", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap button2_h {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2_h", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap close {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap close_d {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close_d", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap close_h {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close_h", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap icon_Clock {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("icon_Clock", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap minimize {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap minimize_d {
-            get;
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize_d", resourceCulture); }
         }
 
         internal static System.Drawing.Bitmap minimize_h {
-            get;
-        }
-        static Resources() {
-            // Runs the shared startup routine before any resource property is first read, so every
-            // static member of this class sees it already done.
-            PriviZo.Startup();
+            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize_h", resourceCulture); }
         }
     }
 }
@@ -242,10 +240,6 @@ namespace PriviZo.Functions.Clock
 		{
             this.BackColor = this.mouseEnterColor;
 		}
-		static ndClockBoard()
-		{
-			PriviZo.Startup();
-		}
 	}
 }
 namespace PriviZo.Functions.Clock
@@ -283,10 +277,6 @@ namespace PriviZo.Functions.Clock
         public ClockNode()
         {
         }
-        static ClockNode()
-		{
-			PriviZo.Startup();
-		}
 	}
 }
 namespace PriviZo.Functions.Clock
@@ -301,10 +291,6 @@ namespace PriviZo.Functions.Clock
         public ClockManage()
         {
         }
-        static ClockManage()
-		{
-			PriviZo.Startup();
-		}
 	}
 }
 namespace PriviZo.Functions.Clock
@@ -315,10 +301,6 @@ namespace PriviZo.Functions.Clock
 
 		public Rings()
 		{
-		}
-		static Rings()
-		{
-			PriviZo.Startup();
 		}
 	}
 }
@@ -401,10 +383,6 @@ namespace PriviZo.Functions.Clock
         public RingNode()
         {
         }
-        static RingNode()
-		{
-			PriviZo.Startup();
-		}
     }
 }
 namespace PriviZo.Functions.Clock
@@ -419,10 +397,6 @@ namespace PriviZo.Functions.Clock
         public RingNodeCompare()
         {
         }
-		static RingNodeCompare()
-		{
-			PriviZo.Startup();
-		}
 	}
 }
 namespace PriviZo.Functions.Clock.Properties {
@@ -432,22 +406,14 @@ namespace PriviZo.Functions.Clock.Properties {
     [global::System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "8.0.0.0")]
     internal sealed partial class Settings : global::System.Configuration.ApplicationSettingsBase {
         
-        private static Settings defaultInstance;
+        private static Settings defaultInstance = ((Settings)(global::System.Configuration.ApplicationSettingsBase.Synchronized(new Settings())));
         
         public static Settings Default {
             get {
-                // Returns whatever the static constructor left in defaultInstance; nothing in this
-                // getter creates an instance.
                 return defaultInstance;
             }
         }
-        static Settings()
-		{
-			PriviZo.Startup();
-			// Runs after Startup, so the default instance is set up only once startup has
-			// completed.
-			old_acctor_mc();
-		}
+
 	}
 }
 namespace PriviZo.Functions.Clock
@@ -463,9 +429,5 @@ namespace PriviZo.Functions.Clock
         public ClockManageiOS4()
         {
         }
-        static ClockManageiOS4()
-		{
-			PriviZo.Startup();
-		}
 	}
 }

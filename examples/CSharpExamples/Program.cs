@@ -9,6 +9,8 @@ namespace CSharpExamples
         {
             switch (args.Length > 0 ? args[0] : "")
             {
+                case "clock":
+                    return ClockExample.Run();
                 case "phone":
                     return PhoneDataExample.Run(DateTime.Parse(args[1]));
                 case "contacts":
@@ -16,7 +18,7 @@ namespace CSharpExamples
                 case "p2p":
                     return P2PExample.Run(args[1], args[2], args[3]);
                 default:
-                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT)");
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock");
                     return 1;
             }
         }
