@@ -9,6 +9,8 @@ namespace CSharpExamples
         {
             switch (args.Length > 0 ? args[0] : "")
             {
+                case "theme":
+                    return ThemeExample.Run();
                 case "clock":
                     return ClockExample.Run();
                 case "phone":
@@ -18,7 +20,7 @@ namespace CSharpExamples
                 case "p2p":
                     return P2PExample.Run(args[1], args[2], args[3]);
                 default:
-                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock");
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock | theme");
                     return 1;
             }
         }

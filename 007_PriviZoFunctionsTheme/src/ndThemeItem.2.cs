@@ -1,0 +1,140 @@
+using System;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace PriviZo.Functions.Theme
+{
+    public delegate void PictureClickEventHandler(object sender, EventArgs e);
+
+    public delegate void CheckedChangedEventHandler(object sender, EventArgs e);
+
+    /// <summary>The tile's states: showing its name, or taking a new one.</summary>
+    public enum IndexCode
+    {
+        Normal = 0,
+        Input = 1
+    }
+
+    public partial class ndThemeItem
+    {
+        public ndThemeItem()
+        {
+            this.InitializeComponent();
+        }
+
+        /// <summary>
+        /// The theme's picture above, its check box and name below; the name's text box takes the
+        /// place of the label while the name is edited.
+        /// </summary>
+        private void InitializeComponent()
+        {
+            this.components = new System.ComponentModel.Container();
+            this.picImage = new PictureBox();
+            this.panel1 = new Panel();
+            this.chkImage = new CheckBox();
+            this.lblLabel = new Label();
+            this.txtLable = new TextBox();
+            this.SuspendLayout();
+            this.picImage.SetBounds(4, 4, 92, 92);
+            this.picImage.SizeMode = PictureBoxSizeMode.Zoom;
+            this.picImage.Name = "picImage";
+            this.chkImage.SetBounds(0, 2, 18, 18);
+            this.chkImage.Name = "chkImage";
+            this.lblLabel.SetBounds(20, 4, 72, 18);
+            this.lblLabel.Name = "lblLabel";
+            this.txtLable.SetBounds(20, 0, 72, 20);
+            this.txtLable.Name = "txtLable";
+            this.txtLable.Visible = false;
+            this.panel1.SetBounds(4, 98, 92, 22);
+            this.panel1.Name = "panel1";
+            this.panel1.Controls.AddRange(new Control[] { this.chkImage, this.lblLabel, this.txtLable });
+            this.Controls.Add(this.picImage);
+            this.Controls.Add(this.panel1);
+            this.Size = new Size(100, 124);
+            this.mouserEnterColor = Color.Orange;
+            this.selectColor = Color.FromArgb(71, 86, 122);
+            this.picImage.Click += (sender, e) => this.PictureClick?.Invoke(this, e);
+            this.chkImage.CheckedChanged += (sender, e) => this.CheckedChanged?.Invoke(this, e);
+            this.txtLable.KeyDown += this.txtLable_KeyDown;
+            this.txtLable.LostFocus += (sender, e) => this.EndEdit(true);
+            this.Resize += this.MainForm_Resize;
+            this.ResumeLayout(false);
+        }
+
+        /// <summary>
+        /// Input shows the name in its text box, chosen, to be typed over; Normal shows the label.
+        /// </summary>
+        private void changeState(int state)
+        {
+            this.currentState = state;
+            bool input = state == (int)IndexCode.Input;
+            if (input)
+            {
+                this.txtLable.Text = this.themeName;
+                this.txtLable.SelectAll();
+            }
+            this.txtLable.Visible = input;
+            this.lblLabel.Visible = !input;
+            if (input) this.txtLable.Focus();
+        }
+
+        private void txtLable_KeyDown(object sender, KeyEventArgs e)
+        {
+            if (e.KeyCode == Keys.Enter) this.EndEdit(true);
+            else if (e.KeyCode == Keys.Escape) this.EndEdit(false);
+        }
+
+        /// <summary>
+        /// Ends an edit: kept, the new name shows and LabelEdited tells of it; else the old name stays.
+        /// </summary>
+        private void EndEdit(bool keep)
+        {
+            if (this.currentState != (int)IndexCode.Input) return;
+            this.changeState((int)IndexCode.Normal);
+            if (!keep) return;
+            this.themeName = this.txtLable.Text;
+            this.lblLabel.Text = this.themeName;
+            this.LabelEdited?.Invoke(this, new LabelEditEventArgs(0, this.themeName));
+        }
+    }
+
+    public partial class PreInstallAppsLocalizedNamesDicts
+    {
+        /// <summary>
+        /// The phone's built-in apps (the 17 whose icons the resources hold), by name, with their
+        /// names in English, Simplified and Traditional Chinese.
+        /// </summary>
+        private void InitDicts()
+        {
+            string[,] names =
+            {
+                { "Calculator", "Calculator", "计算器", "計算機" },
+                { "Calendar", "Calendar", "日历", "行事曆" },
+                { "Camera", "Camera", "相机", "相機" },
+                { "Clock", "Clock", "时钟", "時鐘" },
+                { "iPod", "iPod", "iPod", "iPod" },
+                { "iTunes", "iTunes", "iTunes", "iTunes" },
+                { "Mail", "Mail", "邮件", "郵件" },
+                { "Maps", "Maps", "地图", "地圖" },
+                { "Notes", "Notes", "备忘录", "備忘錄" },
+                { "Phone", "Phone", "电话", "電話" },
+                { "Photos", "Photos", "照片", "照片" },
+                { "Safari", "Safari", "Safari", "Safari" },
+                { "Settings", "Settings", "设置", "設定" },
+                { "Stocks", "Stocks", "股市", "股市" },
+                { "Text", "Text", "短信", "簡訊" },
+                { "Weather", "Weather", "天气", "天氣" },
+                { "YouTube", "YouTube", "YouTube", "YouTube" }
+            };
+            this.enApplicationNamesDict = new System.Collections.Generic.Dictionary<string, string>();
+            this.zhApplicationNamesDict = new System.Collections.Generic.Dictionary<string, string>();
+            this.twApplicationNamesDict = new System.Collections.Generic.Dictionary<string, string>();
+            for (int i = 0; i < names.GetLength(0); i++)
+            {
+                this.enApplicationNamesDict[names[i, 0]] = names[i, 1];
+                this.zhApplicationNamesDict[names[i, 0]] = names[i, 2];
+                this.twApplicationNamesDict[names[i, 0]] = names[i, 3];
+            }
+        }
+    }
+}
