@@ -1,9 +1,6 @@
 using System.Collections;
 using System.Windows.Forms;
-using PriviZo.NDStudio;
-using PriviZo.ControlLibrary;
 using PriviZo.Tools;
-using PriviZo.Tools.SQLite;
 
 using System.Data.SQLite;
 

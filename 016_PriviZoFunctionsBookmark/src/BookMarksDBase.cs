@@ -3,7 +3,6 @@ using System.Data.SQLite;
 using System.Collections;
 using System.Windows.Forms;
 using PriviZo.Tools;
-using PriviZo.NDStudio;
 
 namespace PriviZo.Functions.Bookmark
 {

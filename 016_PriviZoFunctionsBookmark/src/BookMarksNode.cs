@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Forms;
-using PriviZo.Tools.SQLite;
 
 namespace PriviZo.Functions.Bookmark {
   public class BookMarksNode {

@@ -9,6 +9,8 @@ namespace CSharpExamples
         {
             switch (args.Length > 0 ? args[0] : "")
             {
+                case "news":
+                    return NewsExample.Run();
                 case "theme":
                     return ThemeExample.Run();
                 case "clock":
@@ -20,7 +22,7 @@ namespace CSharpExamples
                 case "p2p":
                     return P2PExample.Run(args[1], args[2], args[3]);
                 default:
-                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock | theme");
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock | theme | news (with PHONE_ROOT)");
                     return 1;
             }
         }

@@ -5,7 +5,6 @@ using System.Data.SqlClient;
 using System.Data.Common;
 using System.Data.SQLite;
 using PriviZo.Functions.RssNews;
-using PriviZo.UI;
 
 
 namespace PriviZo.Functions.RssNews.RssUtility

@@ -50,6 +50,7 @@ namespace PriviZo.Functions.RssNews.RssUtility
         public void DeleteFilesComplete()
         {
             RssDB DB = RssDB.Instance;            
+            ndFileHelper phoneFiles = new ndFileHelper(@"RssNews");
             InitProgress();
             foreach (string str in this.GetExsitFilePath())
             {
@@ -65,13 +66,14 @@ namespace PriviZo.Functions.RssNews.RssUtility
                        
                         if(this.DeleteNewsInfoCore(Convert.ToInt32(sdr["ID"])) == 1)
                         {
-                            if (File.Exists(str))
+                            // The listed paths are the phone's, as GetExsitFilePath found them.
+                            if (phoneFiles.Exists(str))
                             {
-                                File.Delete(str);
+                                phoneFiles.Delete(str);
                             }
                             else
                             {
-                                Directory.Delete(str);
+                                phoneFiles.DeleteDirectory(str);
                             }
                         }
 
@@ -94,10 +96,12 @@ namespace PriviZo.Functions.RssNews.RssUtility
             if (DateTime.Now.Subtract(this.dtLevel).Days >= this.oldDays)
             {
                 string sql = @"Select ID,Size,Summary,Source,FullPath from NewsInfo where
-                        ((UpdateDate<(SELECT datetime(Now,'localtime')))
+                        ((UpdateDate < datetime('now', 'localtime', @keptDays))
                         AND 
                         ((IsCollection=0) OR ((@deleteUncheck = 'True') AND (IsCollection=1))))";
-                SQLiteParameter[] deleteParam = new SQLiteParameter[1];
+                SQLiteParameter[] deleteParam = new SQLiteParameter[2];
+                // Only news older than the kept days goes.
+                deleteParam[1] = new SQLiteParameter("@keptDays", "-" + this.oldDays + " days");
                 // Sent as the text "True" or "False" because the SQL compares the parameter as a
                 // string.
                 deleteParam[0] = new SQLiteParameter("@deleteUncheck", StaticCheckClass.isDeleteUncheck.ToString());
@@ -176,7 +180,7 @@ namespace PriviZo.Functions.RssNews.RssUtility
                 {
                     if (StaticCheckClass.isDeleteUncheck == false)
                     {
-                        if (sdr["IsCollection"].ToString() == "0")// 未收藏的新闻自动删除
+                        if (!Convert.ToBoolean(sdr["IsCollection"]))// 未收藏的新闻自动删除
                         {
                             Result = 1;
                         }
