@@ -8,7 +8,7 @@ namespace PriviZo.Functions.Calendar
     /// <summary>
     /// Represents the month in the <see cref="ndMonthCalendar">ndMonthCalendar</see> object.
     /// </summary>
-    internal class Month : IDisposable
+    internal partial class Month : IDisposable
     {
         private ndMonthCalendar m_calendar;
 

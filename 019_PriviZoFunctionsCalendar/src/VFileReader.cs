@@ -5,7 +5,7 @@ namespace PriviZo.Functions.Calendar
     /// <summary>
     /// Declares no members, so instances carry no state.
     /// </summary>
-    public class VFileReader
+    public static partial class VFileReader
     {
     }
 }

@@ -89,8 +89,10 @@ namespace PriviZo.Functions.Calendar
                 }
 
                 isDirtyWeekTextList = false;
-                m_weekRectList.Clear();
             }
+
+            // The rectangles are laid out again on every pass, so the old ones go first.
+            m_weekRectList.Clear();
 
             // Needs at least one week number, otherwise the division throws DivideByZeroException.
             int rowCount = m_weekTextList.Count;
@@ -112,7 +114,7 @@ namespace PriviZo.Functions.Calendar
 
         public void Dispose()
         {
-            m_region.Dispose();
+            if (m_region != null) m_region.Dispose();
         }
 
         #endregion

@@ -40,7 +40,7 @@ namespace PriviZo.Functions.Calendar
 
         public void Dispose()
         {
-            m_region.Dispose();
+            if (m_region != null) m_region.Dispose();
         }
     }
 }

@@ -59,7 +59,7 @@ namespace PriviZo.Functions.Calendar
         /// </summary>
         public void Dispose() 
         {  
-            m_region.Dispose();  
+            if (m_region != null) m_region.Dispose();  
         } 
 
     }
