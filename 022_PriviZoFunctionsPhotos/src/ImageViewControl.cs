@@ -1,8 +1,6 @@
 namespace PriviZo.Functions.Photos
 {
     using PriviZo;
-    using ndTools;
-    using ndUtility;
     using System;
     using System.Runtime.CompilerServices;
     using System.Timers;

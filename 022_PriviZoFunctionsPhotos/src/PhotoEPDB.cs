@@ -1,8 +1,6 @@
 namespace PriviZo.Functions.Photos
 {
     using PriviZo;
-    using NetServices;
-    using NetServices.ConnectionMC;
     using System;
     using System.Data.SQLite;
     using System.Diagnostics.CodeAnalysis;

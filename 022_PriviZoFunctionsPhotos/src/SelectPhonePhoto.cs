@@ -1,11 +1,9 @@
 namespace PriviZo.Functions.Photos
 {
     using PriviZo;
-    using NetServices;
     using System.ComponentModel;
     using System.Runtime.CompilerServices;
     using System.Windows.Forms;
-    using NetServices.ConnectionMC;
 
     public class SelectPhonePhoto : Form
     {

@@ -7,7 +7,7 @@ namespace PriviZo.Functions.Photos
     /// An image button drawn by its owner rather than a real control, so it has no window handle
     /// and gets its clicks from the owner.
     /// </summary>
-    public class ndImageButton
+    public partial class ndImageButton
     {
         private MouseClickHandler mouseClickHandler;
         private bool isClick;
