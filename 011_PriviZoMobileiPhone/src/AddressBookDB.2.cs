@@ -4,7 +4,6 @@ using System.Data;
 using System.Data.SQLite;
 using System.IO;
 using System.Linq;
-using nd.SDT;
 
 namespace PriviZo.Mobile.iPhone
 {
@@ -52,20 +51,9 @@ namespace PriviZo.Mobile.iPhone
             return conn;
         }
 
-        /// <summary>Copies a database file from the phone or to it; false where there was nothing to copy.</summary>
         private bool Transfer(string phonePath, string localFile, bool fromPhone)
         {
-            using (Command phone = new Command())
-            {
-                if (!phone.IsConnected) return false;
-                bool done = fromPhone ? phone.DownloadFile(phonePath, localFile) : phone.UploadFile(localFile, phonePath);
-                if (done)
-                {
-                    long size = new FileInfo(localFile).Length;
-                    DataTransfer?.Invoke(this, new DataTransferEventArgs(size, size, 0, phonePath, false));
-                }
-                return done;
-            }
+            return PhoneDatabase.Transfer(this, phonePath, localFile, fromPhone, DataTransfer);
         }
 
         /// <summary>Writes the changed address book back to the phone, and tells of the change.</summary>
@@ -83,10 +71,7 @@ namespace PriviZo.Mobile.iPhone
 
         private static SQLiteCommand Command(SQLiteConnection conn, string sql, params object[] values)
         {
-            SQLiteCommand cmd = conn.CreateCommand();
-            cmd.CommandText = sql;
-            for (int i = 0; i < values.Length; i++) cmd.Parameters.AddWithValue("@p" + i, values[i] ?? DBNull.Value);
-            return cmd;
+            return PhoneDatabase.Command(conn, sql, values);
         }
 
         private int ExecuteAndGetId(string sql, SQLiteConnection conn)
@@ -113,10 +98,7 @@ namespace PriviZo.Mobile.iPhone
 
         private DataTable ExecuteQuery(string sql, SQLiteConnection conn, params object[] values)
         {
-            DataTable table = new DataTable();
-            using (SQLiteCommand cmd = Command(conn, sql, values))
-            using (SQLiteDataAdapter adapter = new SQLiteDataAdapter(cmd)) adapter.Fill(table);
-            return table;
+            return PhoneDatabase.Query(conn, sql, values);
         }
 
         private IDataReader ExecuteReader(string sql, SQLiteConnection conn)

@@ -122,4 +122,15 @@ Partial Class ndTextBase
         If Me.Parent IsNot Nothing Then Me.Parent.SelectNextControl(Me, forward, True, True, True)
     End Sub
 
+    ''' <summary>
+    ''' Up and Down move the focus back and on where the auto-tab settings include them; True then.
+    ''' </summary>
+    Protected Function MoveFocusByKey(ByVal e As KeyEventArgs, ByVal upMoves As Boolean, ByVal downMoves As Boolean) As Boolean
+        If (e.KeyCode = Keys.Up AndAlso upMoves) OrElse (e.KeyCode = Keys.Down AndAlso downMoves) Then
+            MoveFocus(e.KeyCode = Keys.Down)
+            e.Handled = True
+        End If
+        Return e.Handled
+    End Function
+
 End Class

@@ -8,13 +8,7 @@ Partial Public Class ndTextc
     ''' Up and Down move the focus back and on where ndAutoTab includes them.
     ''' </summary>
     Private Sub ndTextc_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Up AndAlso (m_AutoTab And AutoTabType.Up) <> 0 Then
-            MoveFocus(False)
-            e.Handled = True
-        ElseIf e.KeyCode = Keys.Down AndAlso (m_AutoTab And AutoTabType.Down) <> 0 Then
-            MoveFocus(True)
-            e.Handled = True
-        End If
+        MoveFocusByKey(e, (m_AutoTab And AutoTabType.Up) <> 0, (m_AutoTab And AutoTabType.Down) <> 0)
     End Sub
 
     ''' <summary>

@@ -35,13 +35,7 @@ Partial Public Class ndTextn
     End Sub
 
     Private Sub nText_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-        If e.KeyCode = Keys.Up AndAlso (m_AutoTab And AutoTabType.Up) <> 0 Then
-            MoveFocus(False)
-            e.Handled = True
-        ElseIf e.KeyCode = Keys.Down AndAlso (m_AutoTab And AutoTabType.Down) <> 0 Then
-            MoveFocus(True)
-            e.Handled = True
-        End If
+        MoveFocusByKey(e, (m_AutoTab And AutoTabType.Up) <> 0, (m_AutoTab And AutoTabType.Down) <> 0)
     End Sub
 
     Private Sub nText_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
