@@ -1,7 +1,6 @@
 #region Using Statements in EPPhotoDTO
 
 using System;
-using PriviZo.Mobile.iPhone.EPlayer;
 #endregion
 
 namespace PriviZo.Mobile.iPhone.Photos

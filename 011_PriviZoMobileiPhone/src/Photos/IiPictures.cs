@@ -5,10 +5,7 @@ using System.Drawing;
 using System.Collections.Generic;
 
 using PriviZo.Mobile.iPhone;
-using PriviZo.Mobile.ndSQLite;
-using PriviZo.Mobile.iApplication;
 
-using ndFunctions = PriviZo.Mobile.iPhone.ndFunctions;
 
 #endregion
 

@@ -1,7 +1,6 @@
 #region Using Statements in iPictures
 
 
-using PriviZo.Mobile.iApplication;
 
 #endregion
 

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using PriviZo.Net;
 using PriviZo.Mobile;
 using PriviZo.Mobile.iPhone;
 namespace PriviZo.Mobile.iPhone.Photos
@@ -7,7 +6,7 @@ namespace PriviZo.Mobile.iPhone.Photos
     /// <summary>
     /// Photo list source backed by plain files.
     /// </summary>
-    public class iPicturesFiles : IiPictures
+    public partial class iPicturesFiles : IiPictures
     {
         #region 属性
 

@@ -1,17 +1,15 @@
 using System;
 using System.Collections.Generic;
-using PriviZo.Net;
 using PriviZo.Mobile;
 using PriviZo.Mobile.iPhone;
 using System.Data.SQLite;
-using PriviZo.Mobile.Data;
 
 namespace PriviZo.Mobile.iPhone.Photos
 {
     /// <summary>
     /// Photo list source backed by the phone's SQLite database.
     /// </summary>
-    public class iPicturesSqlist : IiPictures, IDisposable
+    public partial class iPicturesSqlist : IiPictures, IDisposable
     {
         #region  属性
         public override List<iPictures> PicturesList

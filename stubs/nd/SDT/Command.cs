@@ -55,6 +55,13 @@ namespace nd.SDT
             return true;
         }
 
+        /// <summary>The names of the files in a phone folder; none where the phone has no such folder.</summary>
+        public string[] GetFiles(string phoneFolder)
+        {
+            string local = PhoneFolder.Map(phoneFolder);
+            return Directory.Exists(local) ? Array.ConvertAll(Directory.GetFiles(local), Path.GetFileName) : new string[0];
+        }
+
         /// <summary>
         /// The trigger's first line is the action, its second the package's phone path. A package that
         /// can be read is moved into the installed place and the trigger goes; otherwise the failure
