@@ -38,7 +38,11 @@ namespace PriviZo.Mobile.iPhone.Photos
         internal void ReDrawImage(Image img, string thm_path, string jpg_path, bool withThumb)
         {
             using (Bitmap copy = new Bitmap(img)) copy.Save(jpg_path, ImageFormat.Jpeg);
-            if (!withThumb) return;
+            if (withThumb) SaveThumb(img, thm_path);
+        }
+
+        private static void SaveThumb(Image img, string thm_path)
+        {
             float scale = ThumbSize / (float)Math.Max(img.Width, img.Height);
             using (Bitmap thumb = new Bitmap(img, Math.Max(1, (int)(img.Width * scale)), Math.Max(1, (int)(img.Height * scale))))
                 thumb.Save(thm_path, ImageFormat.Jpeg);
@@ -86,6 +90,41 @@ namespace PriviZo.Mobile.iPhone.Photos
             return Path.GetExtension(file).Equals(".PNG", StringComparison.OrdinalIgnoreCase);
         }
 
+        /// <summary>The list that holds the file's picture: the screenshots or the pictures.</summary>
+        protected List<iPictures> ListOf(string file)
+        {
+            return IsScreenshot(file) ? m_ScreenShutList : m_PicturesList;
+        }
+
+        /// <summary>Puts the edited picture in the place of the one it was made from.</summary>
+        protected void Replace(iPictures pic, iPictures edited)
+        {
+            List<iPictures> list = ListOf(pic.filename);
+            int index = list.IndexOf(pic);
+            if (index >= 0) list[index] = edited;
+        }
+
+        /// <summary>Keeps the edited image as a local file, to be put on the phone in the picture's place.</summary>
+        protected string SaveEdit(Image newImage, iPictures pic)
+        {
+            string file = Path.Combine(LocalFolder, "edit_" + pic.filename);
+            ReDrawImage(newImage, null, file, false);
+            return file;
+        }
+
+        /// <summary>Makes the image's thumbnail at locBth and puts it on the phone at srcbth.</summary>
+        protected static void ThumbToPhone(Image srcImage, string srcbth, string locBth)
+        {
+            SaveThumb(srcImage, locBth);
+            using (Command phone = new Command()) phone.UploadFile(locBth, srcbth);
+        }
+
+        protected void ClearLists()
+        {
+            m_PicturesList.Clear();
+            m_ScreenShutList.Clear();
+        }
+
         /// <summary>The next free number in the camera folder (IMG_0001.JPG, …), which a picture and a screenshot share, as they share the thumbnail's name.</summary>
         protected static string NextName(Command phone, string extension)
         {
@@ -104,7 +143,8 @@ namespace PriviZo.Mobile.iPhone.Photos
                 string jpg = Path.Combine(LocalFolder, Path.GetFileName(phonePath));
                 string thm = Path.Combine(LocalFolder, Path.GetFileNameWithoutExtension(phonePath) + ".THM");
                 if (IsScreenshot(phonePath)) File.Copy(localFile, jpg, true);
-                ReDrawImage(image, thm, IsScreenshot(phonePath) ? Path.GetTempFileName() : jpg, true);
+                else ReDrawImage(image, null, jpg, false);
+                SaveThumb(image, thm);
                 phone.UploadFile(jpg, phonePath);
                 phone.UploadFile(thm, Path.ChangeExtension(phonePath, ".THM"));
             }
@@ -128,7 +168,7 @@ namespace PriviZo.Mobile.iPhone.Photos
             Clear();
             using (Command phone = new Command())
                 foreach (string file in PhoneFiles(phone))
-                    (IsScreenshot(file) ? m_ScreenShutList : m_PicturesList).Add(Take(phone, file));
+                    ListOf(file).Add(Take(phone, file));
             return m_PicturesList;
         }
 
@@ -145,7 +185,7 @@ namespace PriviZo.Mobile.iPhone.Photos
             using (Command phone = new Command())
             {
                 iPictures pic = Upload(phone, file, NextName(phone, IsScreenshot(file) ? ".PNG" : ".JPG"));
-                (IsScreenshot(pic.PiciPath) ? m_ScreenShutList : m_PicturesList).Add(pic);
+                ListOf(pic.filename).Add(pic);
                 isSync = true;
                 OnAddPicturesContact(this, pic);
                 return pic;
@@ -158,8 +198,7 @@ namespace PriviZo.Mobile.iPhone.Photos
             {
                 bool deleted = phone.DeleteFile(pic.PiciPath);
                 phone.DeleteFile(pic.ThumbiPath);
-                m_PicturesList.Remove(pic);
-                m_ScreenShutList.Remove(pic);
+                ListOf(pic.filename).Remove(pic);
                 if (deleted) OnDelPicturesContact(this, pic);
                 isSync |= deleted;
                 return deleted;
@@ -171,8 +210,7 @@ namespace PriviZo.Mobile.iPhone.Photos
             using (Command phone = new Command())
             {
                 iPictures edited = Upload(phone, localPath, pic.PiciPath);
-                int index = m_PicturesList.IndexOf(pic);
-                if (index >= 0) m_PicturesList[index] = edited;
+                Replace(pic, edited);
                 isSync = true;
                 return edited;
             }
@@ -180,21 +218,17 @@ namespace PriviZo.Mobile.iPhone.Photos
 
         public override iPictures EditPictures(Image newImage, iPictures pic)
         {
-            string file = Path.Combine(LocalFolder, "edit_" + pic.filename);
-            ReDrawImage(newImage, null, file, false);
-            return EditPictures(file, pic);
+            return EditPictures(SaveEdit(newImage, pic), pic);
         }
 
         public override void GenerateBTHToPhone(Image srcImage, string srcbth, string locBth)
         {
-            ReDrawImage(srcImage, locBth, Path.GetTempFileName(), true);
-            using (Command phone = new Command()) phone.UploadFile(locBth, srcbth);
+            ThumbToPhone(srcImage, srcbth, locBth);
         }
 
         public override void Clear()
         {
-            m_PicturesList.Clear();
-            m_ScreenShutList.Clear();
+            ClearLists();
         }
     }
 }

@@ -52,7 +52,7 @@ namespace PriviZo.Mobile.iPhone.Photos
                 foreach (DataRow row in PhoneDatabase.Query(Connection, "SELECT * FROM Photo ORDER BY primaryKey").Rows)
                 {
                     iPictures pic = Row(phone, row);
-                    (IsScreenshot(pic.filename) ? m_ScreenShutList : m_PicturesList).Add(pic);
+                    ListOf(pic.filename).Add(pic);
                 }
             return m_PicturesList;
         }
@@ -76,7 +76,7 @@ namespace PriviZo.Mobile.iPhone.Photos
                 using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Photo (type, title, captureTime, width, height, directory, filename, recordModDate) VALUES (0, @p0, @p1, @p2, @p3, @p4, @p5, @p6); SELECT last_insert_rowid()",
                     Path.GetFileNameWithoutExtension(file), (long)(DateTime.Now - PhoneDatabase.Epoch).TotalSeconds, pic.width, pic.height, directory, pic.filename, DateTime.Now))
                     pic.primaryKey = Convert.ToInt32(cmd.ExecuteScalar());
-                (IsScreenshot(pic.filename) ? m_ScreenShutList : m_PicturesList).Add(pic);
+                ListOf(pic.filename).Add(pic);
                 Changed();
                 OnAddPicturesContact(this, pic);
                 return pic;
@@ -92,8 +92,7 @@ namespace PriviZo.Mobile.iPhone.Photos
                 phone.DeleteFile(pic.PiciPath);
                 phone.DeleteFile(pic.ThumbiPath);
             }
-            m_PicturesList.Remove(pic);
-            m_ScreenShutList.Remove(pic);
+            ListOf(pic.filename).Remove(pic);
             Changed();
             OnDelPicturesContact(this, pic);
             return true;
@@ -107,8 +106,7 @@ namespace PriviZo.Mobile.iPhone.Photos
                 edited.primaryKey = pic.primaryKey;
                 using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Photo SET width = @p0, height = @p1, recordModDate = @p2 WHERE primaryKey = @p3", edited.width, edited.height, DateTime.Now, pic.primaryKey))
                     cmd.ExecuteNonQuery();
-                int index = m_PicturesList.IndexOf(pic);
-                if (index >= 0) m_PicturesList[index] = edited;
+                Replace(pic, edited);
                 Changed();
                 return edited;
             }
@@ -116,21 +114,17 @@ namespace PriviZo.Mobile.iPhone.Photos
 
         public override iPictures EditPictures(Image newImage, iPictures pic)
         {
-            string file = Path.Combine(LocalFolder, "edit_" + pic.filename);
-            ReDrawImage(newImage, null, file, false);
-            return EditPictures(file, pic);
+            return EditPictures(SaveEdit(newImage, pic), pic);
         }
 
         public override void GenerateBTHToPhone(Image srcImage, string srcbth, string locBth)
         {
-            ReDrawImage(srcImage, locBth, Path.GetTempFileName(), true);
-            using (Command phone = new Command()) phone.UploadFile(locBth, srcbth);
+            ThumbToPhone(srcImage, srcbth, locBth);
         }
 
         public override void Clear()
         {
-            m_PicturesList.Clear();
-            m_ScreenShutList.Clear();
+            ClearLists();
         }
 
         public void Dispose()
