@@ -13,6 +13,12 @@ namespace CSharpTests
     /// <summary>Reaches into forms as a user would: their controls, their handlers and their dialogs.</summary>
     static class Forms
     {
+        /// <summary>An exception inside a modal loop would open Mono's error dialog, which no test answers: it is printed instead.</summary>
+        static Forms()
+        {
+            Application.ThreadException += (sender, e) => Console.Error.WriteLine(e.Exception);
+        }
+
         public static T Field<T>(object owner, string name)
         {
             return (T)owner.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);
@@ -44,8 +50,10 @@ namespace CSharpTests
                 Form dialog = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Modal);
                 if (dialog != null)
                 {
+                    // A dialog that is still filling in its controls is answered at the next tick.
                     timer.Stop();
-                    answer(dialog);
+                    try { answer(dialog); }
+                    catch (InvalidOperationException) { timer.Start(); }
                 }
             };
             timer.Start();
