@@ -24,5 +24,20 @@ namespace PriviZo.Mobile.iPhone
         {
             this.Write((short)val);
         }
+
+        public override void Write(int val)
+        {
+            base.Write(iPodUtility.MaybeSwap(val, this.isbe));
+        }
+
+        public override void Write(short val)
+        {
+            base.Write(iPodUtility.MaybeSwap(val, this.isbe));
+        }
+
+        public override void Write(long val)
+        {
+            base.Write(iPodUtility.MaybeSwap(val, this.isbe));
+        }
     }
 }

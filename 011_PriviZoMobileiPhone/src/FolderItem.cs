@@ -1,3 +1,5 @@
+using System.IO;
+
 namespace PriviZo.Mobile.iPhone
 {
     /// <summary>
@@ -24,6 +26,18 @@ namespace PriviZo.Mobile.iPhone
             this.Name = "mhia";
             Id = id;
             recordPadding = 20;
+        }
+
+        protected override void ReadFields(BinaryReader reader)
+        {
+            unk1 = ReadInt32(reader);
+            Id = ReadInt32(reader);
+        }
+
+        protected override void WriteFields(BinaryWriter writer)
+        {
+            writer.Write(unk1);
+            writer.Write(Id);
         }
     }
 }

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 
 namespace PriviZo.Mobile.iPhone
 {    
@@ -88,12 +89,84 @@ namespace PriviZo.Mobile.iPhone
             nameRecord.BrokenChildPadding = true;
             // Fixed padding for an album record; the file layout depends on it.
             recordPadding = 84;
+            Items = new List<FolderItem>();
         }
 
         public void RemoveItem(int id)
         {
             // Removing an id that is absent does nothing, as Dictionary.Remove just returns false.
             items.Remove(id);
+        }
+
+        protected override void ReadFields(BinaryReader reader)
+        {
+            ReadInt32(reader);
+            itemCount = ReadInt32(reader);
+            PlaylistId = ReadInt32(reader);
+            unk1 = ReadInt32(reader);
+            unk2 = ReadInt16(reader);
+            IsMaster = reader.ReadByte() == 1;
+            PlayMusic = reader.ReadBoolean();
+            Repeat = reader.ReadBoolean();
+            Random = reader.ReadBoolean();
+            ShowTitles = reader.ReadBoolean();
+            TransitionDirection = reader.ReadByte();
+            SlideDuration = ReadInt32(reader);
+            TransitionDuration = ReadInt32(reader);
+            unk3 = ReadInt32(reader);
+            unk4 = ReadInt32(reader);
+            TrackId = ReadInt64(reader);
+            PreviousPlaylistId = ReadInt32(reader);
+        }
+
+        /// <summary>
+        /// The album's kind is 1 for the master album and 2 for the others.
+        /// </summary>
+        protected override void WriteFields(BinaryWriter writer)
+        {
+            writer.Write(1);
+            writer.Write(Items.Count);
+            writer.Write(PlaylistId);
+            writer.Write(unk1);
+            writer.Write(unk2);
+            writer.Write((byte)(IsMaster ? 1 : 2));
+            writer.Write(PlayMusic);
+            writer.Write(Repeat);
+            writer.Write(Random);
+            writer.Write(ShowTitles);
+            writer.Write(TransitionDirection);
+            writer.Write(SlideDuration);
+            writer.Write(TransitionDuration);
+            writer.Write(unk3);
+            writer.Write(unk4);
+            writer.Write(TrackId);
+            writer.Write(PreviousPlaylistId);
+        }
+
+        int itemCount;
+
+        /// <summary>
+        /// The children are the name's detail record, then one item for each photo.
+        /// </summary>
+        protected override void ReadChildren(BinaryReader reader)
+        {
+            nameRecord.Read(reader);
+            Items.Clear();
+            for (int i = 0; i < itemCount; i++)
+            {
+                FolderItem item = new FolderItem(IsBE);
+                item.Read(reader);
+                Items.Add(item);
+            }
+        }
+
+        protected override void WriteChildren(BinaryWriter writer)
+        {
+            nameRecord.Write(writer);
+            foreach (FolderItem item in Items)
+            {
+                item.Write(writer);
+            }
         }
     }
 }

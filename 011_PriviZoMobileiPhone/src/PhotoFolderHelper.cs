@@ -54,6 +54,12 @@ namespace PriviZo.Mobile.iPhone
                 photos.Add(item);
             }
         }
+
+        internal void Add(PhotoHelper photo)
+        {
+            record.Items.Add(new FolderItem(record.IsBE, photo.Id));
+            photos.Add(photo);
+        }
         
     }
 }

@@ -53,6 +53,9 @@ namespace PriviZo.Mobile.iPhone
         {
             this.isPhoto = isPhoto;
             TempPath = tempPath;
+            PhotoDbPath = Path.Combine(tempPath, isPhoto ? "Photo Database" : "ArtworkDB");
+            PhotoDbBackupPath = PhotoDbPath + ".bak";
+            Photos = new List<PhotoHelper>();
 
             if (createFresh && File.Exists(PhotoDbPath))
             {
