@@ -81,6 +81,21 @@ namespace PriviZo.Mobile.iPhone
         {
             return iPodUtility.MaybeSwap(val, this.IsBE);
         }
+
+        protected int ReadInt32(BinaryReader reader)
+        {
+            return MaybeSwap(reader.ReadInt32());
+        }
+
+        protected short ReadInt16(BinaryReader reader)
+        {
+            return MaybeSwap(reader.ReadInt16());
+        }
+
+        protected long ReadInt64(BinaryReader reader)
+        {
+            return MaybeSwap(reader.ReadInt64());
+        }
         #endregion
     }
 }

@@ -39,6 +39,9 @@ namespace PriviZo.Mobile.iPhone
         {
             this.isLibrary = isLibrary;
             this.Name = "mhyp";
+            this.HeaderSize = 0x6c;
+            this.nameRecord = new CommonMhod(DetailType.Title, null, isbe);
+            this.stringDetails.Add(this.nameRecord);
         }
 
         /// <summary>

@@ -29,6 +29,7 @@ namespace PriviZo.Mobile.iPhone
 			rec.PlaylistName = "iPhone";
 			playlists.Add(rec);
 			this.Name = "mhlp";
+			this.HeaderSize = 0x5c;
 		}
 
 		public void RemovePlaylist(Playlist record)

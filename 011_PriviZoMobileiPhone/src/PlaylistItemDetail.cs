@@ -36,6 +36,7 @@ namespace PriviZo.Mobile.iPhone
             : base(isbe)
         {
             this.Name = "mhip";
+            this.HeaderSize = 0x4c;
             // The position record is always the first detail of a new item.
             posrec = new CommonMhod(isbe);
             posrec.Type = DetailType.Misc;

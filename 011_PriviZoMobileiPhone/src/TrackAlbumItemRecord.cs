@@ -9,6 +9,7 @@ namespace PriviZo.Mobile.iPhone
             : base(isbe)
         {
             Name = "mhia";
+            HeaderSize = 0x58;
         }
 
         /// <summary>

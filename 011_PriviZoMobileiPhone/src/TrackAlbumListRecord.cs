@@ -11,6 +11,7 @@ namespace PriviZo.Mobile.iPhone
             : base(isbe)
         {
             this.Name = "mhla";
+            this.HeaderSize = 0x5c;
         }
 
         public ReadOnlyCollection<TrackAlbumItemRecord> Albums => new(albums);

@@ -18,6 +18,8 @@ namespace PriviZo.Mobile.iPhone
             : base(isbe)
         {
             this.Name = "mhlt";
+            this.HeaderSize = 0x5c;
+            this.Tracks = new ReadOnlyCollection<Track>(tracks.Values);
         }
 
         public void Remove(int id)

@@ -74,7 +74,27 @@ namespace PriviZo.Mobile.iPhone
 		 Playlist = 2,
 		 PlaylistDuplicate = 3,
 		 AlbumList = 4,
-		 PlaylistDuplicateDuplicate = 5
+		 PlaylistDuplicateDuplicate = 5,
+		 Podcast = PlaylistDuplicate
+	}
+
+	/// <summary>
+	/// The kind of a detail record (mhod): strings below 50 (but chapter data) and from 200, a
+	/// playlist item's position at 100.
+	/// </summary>
+	internal enum DetailType
+	{
+		Title = 1,
+		Location = 2,
+		Album = 3,
+		Artist = 4,
+		ChapterData = 17,
+		Misc = 100
+	}
+
+	internal enum SortOrder
+	{
+		Manual = 1
 	}
 
 	internal enum IndexType

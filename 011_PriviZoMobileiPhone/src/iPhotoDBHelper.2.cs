@@ -23,7 +23,9 @@ namespace PriviZo.Mobile.iPhone
         /// <summary>
         /// The thumbnail formats made for each picture: for photos, or for track artwork.
         /// </summary>
-        private int[] ThumbFormats => this.isPhoto ? new[] { 3004, 3011 } : new[] { 3002, 3003 };
+        private int[] ThumbFormats => this.isPhoto
+            ? new[] { (int)ThumbnailType.PhotoBrowser, (int)ThumbnailType.Misc }
+            : new[] { (int)ThumbnailType.CoverFlow, (int)ThumbnailType.TrackBrowser };
 
         /// <summary>
         /// Reads the database anew; createFresh, or a database that has no file yet, starts an empty
@@ -137,6 +139,7 @@ namespace PriviZo.Mobile.iPhone
         public void Save()
         {
             this.SaveStarted?.Invoke(this, EventArgs.Empty);
+            Directory.CreateDirectory(Path.GetDirectoryName(this.PhotoDbPath));
             using (EndianBinaryWriter writer = new EndianBinaryWriter(File.Create(this.PhotoDbPath), this.IsBE))
             {
                 long file = this.WriteHeader(writer, "mhfd", 0x84, 0, 0, 2, 3, 0, NextId(this.photos.Keys));
@@ -180,7 +183,7 @@ namespace PriviZo.Mobile.iPhone
                 graphics.DrawImage(image, name.HorizontalPadding, name.VerticalPadding, name.ImageWidth, name.ImageHeight);
                 data = ImagePacker.ToRgb565(canvas, format.PackFormat == PackFormat.Rgb565BE);
             }
-            string folder = this.isPhoto ? Path.Combine(this.TempPath, "Thumbs") : this.TempPath;
+            string folder = Path.Combine(Path.GetDirectoryName(this.PhotoDbPath), this.isPhoto ? "Thumbs" : "");
             this.dfr = new DataFile(folder, this.isPhoto ? ":Thumbs:" : ":", format.CorrelationId, data.Length, MapSize);
             this.dfr.Append(name, data);
             if (!this.iThumbPathList.Contains(this.dfr.LocalPath))

@@ -53,7 +53,7 @@ namespace PriviZo.Mobile.iPhone
         {
             this.isPhoto = isPhoto;
             TempPath = tempPath;
-            PhotoDbPath = Path.Combine(tempPath, isPhoto ? "Photo Database" : "ArtworkDB");
+            PhotoDbPath = isPhoto ? Path.Combine(tempPath, "Photo Database") : Path.Combine(tempPath, "Artwork", "ArtworkDB");
             PhotoDbBackupPath = PhotoDbPath + ".bak";
             Photos = new List<PhotoHelper>();
 

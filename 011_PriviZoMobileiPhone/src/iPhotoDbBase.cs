@@ -70,20 +70,5 @@ namespace PriviZo.Mobile.iPhone
             writer.Write(this.TotalSize);
             writer.BaseStream.Position = end;
         }
-
-        protected int ReadInt32(BinaryReader reader)
-        {
-            return MaybeSwap(reader.ReadInt32());
-        }
-
-        protected short ReadInt16(BinaryReader reader)
-        {
-            return MaybeSwap(reader.ReadInt16());
-        }
-
-        protected long ReadInt64(BinaryReader reader)
-        {
-            return MaybeSwap(reader.ReadInt64());
-        }
     }
 }

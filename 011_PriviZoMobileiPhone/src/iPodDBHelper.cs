@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Collections.ObjectModel;
 using System.Collections.Generic;
+using System.Linq;
 using ndUtility.Imaging;
 
 namespace PriviZo.Mobile.iPhone
@@ -81,6 +82,11 @@ namespace PriviZo.Mobile.iPhone
             this.controlpath = controlpath;
             this.firmwareVersion = version;
             ipoddbpath = iPodDbPath;
+            ControlDirectoryName = Path.GetFileName(controlpath.TrimEnd('/', '\\'));
+            iTunesDbPath = string.IsNullOrEmpty(iPodDbPath) ? Path.Combine(controlpath, "iTunes", "iTunesDB") : iPodDbPath;
+            iTunesDbBackupPath = iTunesDbPath + ".bak";
+            MusicBasePath = Path.Combine(controlpath, "Music");
+            PlayCountsPath = Path.Combine(controlpath, "iTunes", "Play Counts");
             // Kept so it can be read back through SerialNumberForHashing.
             _SerialNumberForHashing = SerialNumber;
 
@@ -157,11 +163,14 @@ namespace PriviZo.Mobile.iPhone
 
         internal iPhotoDBHelper ArtworkDatabase { get { return this.artdbhelper; } }
 
+        /// <summary>
+        /// The master playlist's id.
+        /// </summary>
         public int MasterPlaylist
         {
             get
             {
-                return this.iPodDb.Version;
+                return this.playlists.First(playlist => playlist.IsMaster).Id;
             }
         }
 

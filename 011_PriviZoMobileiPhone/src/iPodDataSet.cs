@@ -13,6 +13,7 @@ namespace PriviZo.Mobile.iPhone
 			: base (isbe)
 		{
 			this.Name = "mhsd";
+			this.HeaderSize = 0x60;
 		}
 
 		public iPodDataSet(DataSetType type, bool isbe)

@@ -57,6 +57,7 @@ namespace PriviZo.Mobile.iPhone
 			this.dbhelper = dbhelper;
 
 			this.Name = "mhbd";
+			this.HeaderSize = 0x68;
 		}
 	}
 

@@ -15,11 +15,11 @@ namespace PriviZo.Mobile.iPhone
         /// </summary>
         static Dictionary<int, ThumbFormat> artwork_formats = new Dictionary<int, ThumbFormat>
         {
-            // Photos: a small and a larger thumbnail; album artwork: two square sizes.
+            // Photos: the browser's thumbnail and a larger one; album artwork: two square sizes.
             { 3004, new ThumbFormat(3004, 55, 55, 56, 55, 56 * 55 * 2, 56 * 55 * 2, PackFormat.Rgb565, 0) },
             { 3011, new ThumbFormat(3011, 79, 79, 80, 79, 80 * 79 * 2, 80 * 79 * 2, PackFormat.Rgb565, 0) },
-            { 3002, new ThumbFormat(3002, 128, 128, 128, 128, 128 * 128 * 2, 128 * 128 * 2, PackFormat.Rgb565, 0) },
-            { 3003, new ThumbFormat(3003, 64, 64, 64, 64, 64 * 64 * 2, 64 * 64 * 2, PackFormat.Rgb565, 0) },
+            { 3001, new ThumbFormat(3001, 128, 128, 128, 128, 128 * 128 * 2, 128 * 128 * 2, PackFormat.Rgb565, 0) },
+            { 3006, new ThumbFormat(3006, 64, 64, 64, 64, 64 * 64 * 2, 64 * 64 * 2, PackFormat.Rgb565, 0) },
         };
 
         /// <summary>

@@ -9,6 +9,8 @@ namespace CSharpExamples
         {
             switch (args.Length > 0 ? args[0] : "")
             {
+                case "music":
+                    return MusicExample.Run(args[1], args[2]);
                 case "albums":
                     return PhotoAlbumsExample.Run(args[1], args[2].Split(','));
                 case "camera":
@@ -32,7 +34,7 @@ namespace CSharpExamples
                 case "p2p":
                     return P2PExample.Run(args[1], args[2], args[3]);
                 default:
-                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock | theme | news (with PHONE_ROOT) | vcal FILE | contactitem | photos FILE,FILE,... | camera FILE (with PHONE_ROOT) | albums FOLDER FILE,FILE,...");
+                    Console.WriteLine("Examples: p2p BASE_URL SAVE_FOLDER FILE[,FILE...] | contacts | phone DATE (both with PHONE_ROOT) | clock | theme | news (with PHONE_ROOT) | vcal FILE | contactitem | photos FILE,FILE,... | camera FILE (with PHONE_ROOT) | albums FOLDER FILE,FILE,... | music FILE FILE (with PHONE_ROOT)");
                     return 1;
             }
         }

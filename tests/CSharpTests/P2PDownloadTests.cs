@@ -96,7 +96,8 @@ namespace CSharpTests
         [Fact]
         public void DownFileRunsThreeAtATimeStartsTheMostUrgentNextAndTheFilesArriveWhole()
         {
-            Serve(200000, 150000, 150000, 150000, 150000, 150000);
+            // The urgent file is the largest, so it is still coming in when the test looks.
+            Serve(200000, 150000, 150000, 150000, 150000, 600000);
             List<string> events = new List<string>();
             for (int i = 0; i < 4; i++) p2p.DownFile(Task(i, events));
             P2pTaskInfo urgent = Task(4, events);
