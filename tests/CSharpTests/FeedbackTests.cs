@@ -118,9 +118,6 @@ namespace CSharpTests
         [Fact]
         public void TheHelpLinkDoesNotBreakTheFormWhereNoHandlerOpensIt()
         {
-            // Where xdg-open is installed it would start a text browser (lynx) that holds the test
-            // run's output open; `true` stands in for the browser.
-            Environment.SetEnvironmentVariable("BROWSER", "true");
             SendForm form = new SendForm();
             form.Show();
             Forms.Invoke(form, "llbl_ask_LinkClicked", form, null);
