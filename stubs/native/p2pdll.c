@@ -128,6 +128,15 @@ static void post(Display *dpy, Atom atom, void *hwnd, DownloadInfo *info)
     XFlush(dpy);
 }
 
+/* Mono stops a thread for its garbage collector with a signal, and a socket read or write that
+   has a time-out is not restarted after one (it fails with EINTR): such a call is made again. */
+static ssize_t read_again(int fd, void *buffer, size_t length)
+{
+    ssize_t got;
+    do got = read(fd, buffer, length); while (got < 0 && errno == EINTR);
+    return got;
+}
+
 /* Opens the source: a file URL, or an http URL on a socket whose answer's header is read. Sets
    *size to the length when it is known, else -1. Returns a descriptor or a negative result code. */
 static int open_source(const char *url, long long *size)
@@ -162,10 +171,12 @@ static int open_source(const char *url, long long *size)
     int connected = connect(fd, addr->ai_addr, addr->ai_addrlen) == 0;
     freeaddrinfo(addr);
     snprintf(request, sizeof request, "GET %s HTTP/1.0\r\nHost: %s\r\nConnection: close\r\n\r\n", path ? path : "/", host);
-    if (!connected || write(fd, request, strlen(request)) < 0) { close(fd); return E_URL_SIZE; }
+    ssize_t sent = -1;
+    if (connected) do sent = write(fd, request, strlen(request)); while (sent < 0 && errno == EINTR);
+    if (sent < 0) { close(fd); return E_URL_SIZE; }
     /* The header is read a byte at a time, so that the body starts right after it. */
     size_t len = 0;
-    while (len < sizeof header - 1 && read(fd, header + len, 1) == 1) {
+    while (len < sizeof header - 1 && read_again(fd, header + len, 1) == 1) {
         header[++len] = 0;
         if (len >= 4 && strcmp(header + len - 4, "\r\n\r\n") == 0) break;
     }
@@ -231,7 +242,7 @@ int NdP2PDown(const char *url, const char *path, int id, int force, void *hwnd, 
     ssize_t got;
     info->llFileSize = size;
     result = E_SUCCESS;
-    while ((got = read(src, buffer, sizeof buffer)) != 0) {
+    while ((got = read_again(src, buffer, sizeof buffer)) != 0) {
         if (task->stop) { result = E_STOP; break; }
         if (got < 0 || fwrite(buffer, 1, (size_t)got, out) != (size_t)got) { result = E_FAIL; break; }
         info->llDownSize += got;
