@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.IO.Compression;
+using System.Text;
 
 namespace PriviZo.Mobile.iPhone
 {
@@ -80,6 +81,39 @@ namespace PriviZo.Mobile.iPhone
         public byte[] MaybeSwap(byte[] val)
         {
             return iPodUtility.MaybeSwap(val, this.IsBE);
+        }
+
+        /// <summary>
+        /// Reads a record's four-letter tag; one that isn't the tag expected (when one is) means
+        /// the file is not what it should be.
+        /// </summary>
+        internal static string ReadTag(BinaryReader reader, string expected, bool isbe)
+        {
+            long start = reader.BaseStream.Position;
+            string tag = Encoding.ASCII.GetString(iPodUtility.MaybeSwap(reader.ReadBytes(4), isbe));
+            if (expected != null && tag != expected)
+            {
+                throw new InvalidDataException(string.Format("Expected a {0} record at {1}, found {2}.", expected, start, tag));
+            }
+            return tag;
+        }
+
+        internal static void WriteTag(BinaryWriter writer, string tag, bool isbe)
+        {
+            writer.Write(iPodUtility.MaybeSwap(Encoding.ASCII.GetBytes(tag), isbe));
+        }
+
+        /// <summary>
+        /// Writes the size of the record that starts at start, up to the writer's position, into
+        /// its header's third word; returns that size.
+        /// </summary>
+        internal static int PatchTotal(BinaryWriter writer, long start)
+        {
+            long end = writer.BaseStream.Position;
+            writer.BaseStream.Position = start + 8;
+            writer.Write((int)(end - start));
+            writer.BaseStream.Position = end;
+            return (int)(end - start);
         }
 
         protected int ReadInt32(BinaryReader reader)

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using System.Text;
 
 namespace PriviZo.Mobile.iPhone
 {
@@ -18,13 +17,7 @@ namespace PriviZo.Mobile.iPhone
         /// </summary>
         protected void ReadHeader(BinaryReader reader)
         {
-            long start = reader.BaseStream.Position;
-            string tag = Encoding.ASCII.GetString(MaybeSwap(reader.ReadBytes(4)));
-            if (this.Name != null && tag != this.Name)
-            {
-                throw new InvalidDataException(string.Format("Expected a {0} record at {1}, found {2}.", this.Name, start, tag));
-            }
-            this.Name = tag;
+            this.Name = ReadTag(reader, this.Name, this.IsBE);
             this.HeaderSize = ReadInt32(reader);
             this.TotalSize = ReadInt32(reader);
         }
@@ -59,7 +52,7 @@ namespace PriviZo.Mobile.iPhone
         protected long BeginItem(BinaryWriter writer, int second)
         {
             long start = writer.BaseStream.Position;
-            writer.Write(MaybeSwap(Encoding.ASCII.GetBytes(this.Name)));
+            WriteTag(writer, this.Name, this.IsBE);
             writer.Write(this.HeaderSize);
             writer.Write(second);
             return start;
@@ -78,11 +71,7 @@ namespace PriviZo.Mobile.iPhone
         /// </summary>
         protected void EndItem(BinaryWriter writer, long start)
         {
-            long end = writer.BaseStream.Position;
-            this.TotalSize = (int)(end - start);
-            writer.BaseStream.Position = start + 8;
-            writer.Write(this.TotalSize);
-            writer.BaseStream.Position = end;
+            this.TotalSize = PatchTotal(writer, start);
         }
     }
 }

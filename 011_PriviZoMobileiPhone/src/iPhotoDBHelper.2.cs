@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Linq;
-using System.Text;
 using ndUtility.Imaging;
 
 namespace PriviZo.Mobile.iPhone
@@ -151,8 +150,8 @@ namespace PriviZo.Mobile.iPhone
                 {
                     this.WriteHeader(writer, "mhif", 0x7c, 0x7c, 0, format, iPodUtility.LookupThumbFormat(format).Size);
                 }
-                PatchTotal(writer, set);
-                PatchTotal(writer, file);
+                ItemBase.PatchTotal(writer, set);
+                ItemBase.PatchTotal(writer, file);
             }
             this.addedPhotos.Clear();
             this.removedPhotos.Clear();
@@ -201,17 +200,17 @@ namespace PriviZo.Mobile.iPhone
             {
                 record.Write(writer);
             }
-            PatchTotal(writer, set);
+            ItemBase.PatchTotal(writer, set);
         }
 
         /// <summary>
         /// Writes a header: the tag, the header's size, the second word (a total size that
-        /// PatchTotal fills in, or a list's count), the values, then zeros to the header's size.
+        /// ItemBase.PatchTotal fills in, or a list's count), the values, then zeros to the header's size.
         /// </summary>
         private long WriteHeader(BinaryWriter writer, string tag, int headerSize, int second, params int[] values)
         {
             long start = writer.BaseStream.Position;
-            writer.Write(iPodUtility.MaybeSwap(Encoding.ASCII.GetBytes(tag), this.IsBE));
+            ItemBase.WriteTag(writer, tag, this.IsBE);
             writer.Write(headerSize);
             writer.Write(second);
             foreach (int value in values)
@@ -222,25 +221,13 @@ namespace PriviZo.Mobile.iPhone
             return start;
         }
 
-        private static void PatchTotal(BinaryWriter writer, long start)
-        {
-            long end = writer.BaseStream.Position;
-            writer.BaseStream.Position = start + 8;
-            writer.Write((int)(end - start));
-            writer.BaseStream.Position = end;
-        }
-
         /// <summary>
         /// Reads a header and leaves the reader at its end: the second word, then count values.
         /// </summary>
         private int[] ReadHeader(BinaryReader reader, string tag, int count)
         {
             long start = reader.BaseStream.Position;
-            string found = Encoding.ASCII.GetString(iPodUtility.MaybeSwap(reader.ReadBytes(4), this.IsBE));
-            if (found != tag)
-            {
-                throw new InvalidDataException(string.Format("Expected a {0} record at {1}, found {2}.", tag, start, found));
-            }
+            ItemBase.ReadTag(reader, tag, this.IsBE);
             int headerSize = iPodUtility.MaybeSwap(reader.ReadInt32(), this.IsBE);
             int[] values = new int[count + 1];
             for (int i = 0; i <= count; i++)

@@ -1,5 +1,4 @@
 using System.IO;
-using System.Text;
 
 namespace PriviZo.Mobile.iPhone
 {
@@ -37,11 +36,7 @@ namespace PriviZo.Mobile.iPhone
         public void Read(BinaryReader reader)
         {
             long start = reader.BaseStream.Position;
-            string tag = Encoding.ASCII.GetString(MaybeSwap(reader.ReadBytes(4)));
-            if (tag != this.Name)
-            {
-                throw new InvalidDataException(string.Format("Expected a {0} record at {1}, found {2}.", this.Name, start, tag));
-            }
+            ReadTag(reader, this.Name, this.IsBE);
             this.HeaderSize = this.ReadInt32(reader);
             this.TotalSize = this.ReadInt32(reader);
             this.ReadFields(reader);
@@ -56,18 +51,17 @@ namespace PriviZo.Mobile.iPhone
         public void Write(BinaryWriter writer)
         {
             long start = writer.BaseStream.Position;
-            writer.Write(MaybeSwap(Encoding.ASCII.GetBytes(this.Name)));
+            WriteTag(writer, this.Name, this.IsBE);
             writer.Write(0);
             writer.Write(0);
             this.WriteFields(writer);
             writer.Write(new byte[this.recordPadding]);
             this.HeaderSize = (int)(writer.BaseStream.Position - start);
             this.WriteChildren(writer);
+            this.TotalSize = PatchTotal(writer, start);
             long end = writer.BaseStream.Position;
-            this.TotalSize = (int)(end - start);
             writer.BaseStream.Position = start + 4;
             writer.Write(this.HeaderSize);
-            writer.Write(this.TotalSize);
             writer.BaseStream.Position = end;
         }
     }
