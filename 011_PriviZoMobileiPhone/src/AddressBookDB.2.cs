@@ -152,7 +152,8 @@ namespace PriviZo.Mobile.iPhone
         private List<ContactPerson> GetPersonDTOList(List<int> idList, bool withImage, bool numfilter, SQLiteConnection conn, Action<ImOrExportEventArgs> progress)
         {
             conn = conn ?? addressBookConn;
-            DataTable persons = ExecuteQuery("SELECT p.*, g.Name AS GroupName FROM ABPerson p LEFT JOIN ABGroupMembers m ON m.member_id = p.ROWID LEFT JOIN ABGroup g ON g.ROWID = m.group_id ORDER BY p.ROWID", conn);
+            DataTable persons = ExecuteQuery("SELECT p.*, (SELECT g.Name FROM ABGroupMembers m JOIN ABGroup g ON g.ROWID = m.group_id" +
+                " WHERE m.member_id = p.ROWID ORDER BY g.ROWID LIMIT 1) AS GroupName FROM ABPerson p ORDER BY p.ROWID", conn);
             DataTable values = ExecuteQuery("SELECT v.*, l.value AS LabelKey FROM ABMultiValue v LEFT JOIN ABMultiValueLabel l ON l.ROWID = v.label ORDER BY v.UID", conn);
             List<ContactPerson> list = new List<ContactPerson>();
             foreach (DataRow row in persons.Rows)

@@ -42,7 +42,7 @@ namespace PriviZo.Functions.Calendar
 
         public void Dispose()
         {
-            m_region.Dispose();
+            if (m_region != null) m_region.Dispose();
         }
     }
 }

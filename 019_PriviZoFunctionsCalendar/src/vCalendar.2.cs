@@ -89,7 +89,7 @@ namespace PriviZo.Functions.Calendar
                 }
                 if (current != null && last != null && (line.StartsWith(" ") || line.StartsWith("\t") || (line.Length > 0 && !vCalendar.IsNode(line))))
                 {
-                    last.NodeValue += line.TrimStart(' ', '\t');
+                    last.NodeValue += line.StartsWith(" ") || line.StartsWith("\t") ? line.Substring(1) : line;
                     continue;
                 }
                 int colon = line.IndexOf(':');

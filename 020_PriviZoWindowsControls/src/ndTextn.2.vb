@@ -54,8 +54,8 @@ Partial Public Class ndTextn
     ''' Leaving rounds the number per ndRoundMode to ndDecimalCount decimals and shows it formatted.
     ''' </summary>
     Private Sub nText_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
-        Dim scale As Double = Math.Pow(10, m_DecCount)
-        Dim value As Double = ParseNumber(m_TextBox.Text)
+        Dim scale As Decimal = CDec(Math.Pow(10, m_DecCount))
+        Dim value As Decimal = CDec(ParseNumber(m_TextBox.Text))
         Select Case m_RoundMode
             Case RoundModeEnum.Round
                 value = Math.Round(value, m_DecCount, MidpointRounding.AwayFromZero)
@@ -66,7 +66,7 @@ Partial Public Class ndTextn
             Case Else
                 value = Math.Truncate(value * scale) / scale
         End Select
-        ndTextBind = value
+        ndTextBind = CDbl(value)
     End Sub
 
     Private Shared Function ParseNumber(ByVal text As String) As Double

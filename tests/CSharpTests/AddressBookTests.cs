@@ -58,7 +58,9 @@ namespace CSharpTests
             {
                 Assert.Equal(2, book.GetABPersons().Rows.Count);
                 Assert.Equal(new[] { "Babbage Charles", "Lovelace Ada" }, book.LoadContactNameList().Rows.Cast<System.Data.DataRow>().Select(r => r["Name"].ToString()));
+                book.ExecuteQuery("INSERT INTO ABGroup (Name) VALUES ('Family'); INSERT INTO ABGroupMembers (group_id, member_type, member_id) SELECT last_insert_rowid(), 0, 1");
                 List<ContactPerson> people = book.GetPersonDTOList(null, false, false, null);
+                Assert.Equal(2, people.Count);
                 Assert.Equal("Friends", people[0].GroupName);
                 Assert.Equal(new object[] { "020 7946 0001", "cb@engine.example" }, people[1].PropertyList.Select(p => p.Value));
                 Assert.Equal(SystemLabelTypes.Work, people[1].PropertyList[1].LabelKey);

@@ -12,7 +12,7 @@ namespace CSharpTests
     {
         private const string TwoEvents = "BEGIN:VCALENDAR\r\nVERSION:1.0\r\n" +
             "BEGIN:VEVENT\r\nSUMMARY:Stand-up\r\nDTSTART:20260302T090000\r\nDESCRIPTION;ENCODING=QUOTED-PRINTABLE;CHARSET=UTF-8:=E6=97=A9=E4=BC=9A=\r\n today\r\nLOCATION:\r\nEND:VEVENT\r\n" +
-            "BEGIN:VEVENT\r\nSUMMARY:Review\r\nDTSTART:20260305T140000\r\nEND:VEVENT\r\nEND:VCALENDAR\r\n";
+            "BEGIN:VEVENT\r\nSUMMARY:Review\r\nDTSTART:20260305T140000\r\nLOCATION:Bring the\r\n  x-rays\r\nEND:VEVENT\r\nEND:VCALENDAR\r\n";
 
         [Fact]
         public void VCalendarReadsEventsAndWritesChangesThatReadBack()
@@ -23,7 +23,8 @@ namespace CSharpTests
             Assert.Equal(new[] { "Stand-up", "Review" }, events.ConvertAll(e => e.getValue("SUMMARY")));
             Assert.Equal("早会 today", events[0].getValue(new VNode("DESCRIPTION")));
             Assert.Equal("", events[0].getValue("LOCATION"));
-            Assert.Null(events[1].getValue("LOCATION"));
+            Assert.Null(events[1].getValue("RRULE"));
+            Assert.Equal("Bring the x-rays", events[1].getValue("LOCATION"));
             Assert.True(events[1].setValue("SUMMARY", "Review moved"));
             Assert.True(events[1].setValue(new VNode("DESCRIPTION", new[] { "ENCODING=QUOTED-PRINTABLE", "CHARSET=UTF-8" }), "评审 = 2"));
             VFileReader.Write(file, events);
@@ -32,6 +33,16 @@ namespace CSharpTests
             Assert.Equal("Review moved", again[1].getValue("SUMMARY"));
             Assert.Equal("评审 = 2", again[1].getValue("DESCRIPTION"));
             Assert.Equal("早会 today", again[0].getValue("DESCRIPTION"));
+        }
+
+        [Fact]
+        public void MonthPartsDisposeBeforeTheirRegionIsBuilt()
+        {
+            using (ndMonthEvent calendar = new ndMonthEvent())
+            {
+                new eWeekNumber(calendar).Dispose();
+                new eHeader(calendar).Dispose();
+            }
         }
 
         [Fact]

@@ -105,6 +105,8 @@ namespace CSharpTests
 
             iPictures added = pictures.AddPictures(Picture("beach.jpg", 30, 30, ImageFormat.Jpeg));
             Assert.Equal(2, added.primaryKey);
+            Assert.Equal("beach", added.title);
+            Assert.Equal("first", pictures.EditPictures(Picture("sunset.jpg", 20, 10, ImageFormat.Jpeg), pictures.PicturesList[0]).title);
             Assert.True(pictures.DeletePictures(pictures.PicturesList[0]));
             Assert.False(pictures.DeletePictures(new iPictures { primaryKey = 99 }));
             pictures.Dispose();

@@ -128,6 +128,13 @@ Public Class ControlsTests
         number.ndMinus = False
         Type("{HOME}-{ENTER}")
         Assert.Equal("3", number.Text)
+        number.ndDecimalCount = 2
+        number.ndRoundMode = ndTextn.RoundModeEnum.None
+        number.Focus()
+        Pump()
+        Inner(number).SelectAll()
+        Type("1.15{ENTER}")
+        Assert.Equal("1.15", number.Text)
     End Sub
 
     <Fact>

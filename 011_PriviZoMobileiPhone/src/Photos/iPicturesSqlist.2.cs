@@ -37,7 +37,17 @@ namespace PriviZo.Mobile.iPhone.Photos
 
         private iPictures Row(Command phone, DataRow row)
         {
-            iPictures pic = Take(phone, MediaFolder + row["directory"] + "/" + row["filename"]);
+            return Fill(Take(phone, MediaFolder + row["directory"] + "/" + row["filename"]), row);
+        }
+
+        /// <summary>The entry with the columns that its row in table Photo holds.</summary>
+        private iPictures Fill(iPictures pic, int primaryKey)
+        {
+            return Fill(pic, PhoneDatabase.Query(Connection, "SELECT * FROM Photo WHERE primaryKey = @p0", primaryKey).Rows[0]);
+        }
+
+        private static iPictures Fill(iPictures pic, DataRow row)
+        {
             pic.primaryKey = Convert.ToInt32(row["primaryKey"]);
             pic.type = Convert.ToInt32(row["type"]);
             pic.title = row["title"].ToString();
@@ -75,7 +85,7 @@ namespace PriviZo.Mobile.iPhone.Photos
                 string directory = pic.directory.Substring(MediaFolder.Length);
                 using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Photo (type, title, captureTime, width, height, directory, filename, recordModDate) VALUES (0, @p0, @p1, @p2, @p3, @p4, @p5, @p6); SELECT last_insert_rowid()",
                     Path.GetFileNameWithoutExtension(file), (long)(DateTime.Now - PhoneDatabase.Epoch).TotalSeconds, pic.width, pic.height, directory, pic.filename, DateTime.Now))
-                    pic.primaryKey = Convert.ToInt32(cmd.ExecuteScalar());
+                    Fill(pic, Convert.ToInt32(cmd.ExecuteScalar()));
                 ListOf(pic.filename).Add(pic);
                 Changed();
                 OnAddPicturesContact(this, pic);
@@ -103,9 +113,9 @@ namespace PriviZo.Mobile.iPhone.Photos
             using (Command phone = new Command())
             {
                 iPictures edited = Upload(phone, localPath, pic.PiciPath);
-                edited.primaryKey = pic.primaryKey;
                 using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Photo SET width = @p0, height = @p1, recordModDate = @p2 WHERE primaryKey = @p3", edited.width, edited.height, DateTime.Now, pic.primaryKey))
                     cmd.ExecuteNonQuery();
+                Fill(edited, pic.primaryKey);
                 Replace(pic, edited);
                 Changed();
                 return edited;
