@@ -8,6 +8,10 @@ namespace PriviZo.Functions.Clock.Properties {
     [global::System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "2.0.0.0")]
     internal class Resources {
         
+        /// <summary>
+        /// Never assigned in the code shown; the ResourceManager property below is an auto-property
+        /// and does not read this field.
+        /// </summary>
         private static global::System.Resources.ResourceManager resourceMan;
         
         /// <summary>
@@ -24,12 +28,7 @@ namespace PriviZo.Functions.Clock.Properties {
         /// </summary>
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Advanced)]
         internal static global::System.Resources.ResourceManager ResourceManager {
-            get {
-                if (object.ReferenceEquals(resourceMan, null)) {
-                    resourceMan = new global::System.Resources.ResourceManager("PriviZo.Functions.Clock.Properties.Resources", typeof(Resources).Assembly);
-                }
-                return resourceMan;
-            }
+            get;
         }
         
         /// <summary>
@@ -47,83 +46,83 @@ namespace PriviZo.Functions.Clock.Properties {
         }
 
         internal static System.Drawing.Bitmap background_black {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_black", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap background_empty {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_empty", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap background_white {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("background_white", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap BottomPanel_Background {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("BottomPanel_Background", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap btn {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap btn_d {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn_d", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap btn_h {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("btn_h", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button1 {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button1_d {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1_d", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button1_h {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button1_h", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button2 {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button2_d {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2_d", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap button2_h {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("button2_h", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap close {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap close_d {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close_d", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap close_h {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("close_h", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap icon_Clock {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("icon_Clock", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap minimize {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap minimize_d {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize_d", resourceCulture); }
+            get;
         }
 
         internal static System.Drawing.Bitmap minimize_h {
-            get { return (System.Drawing.Bitmap)ResourceManager.GetObject("minimize_h", resourceCulture); }
+            get;
         }
     }
 }

@@ -16,7 +16,9 @@ namespace PriviZo.Mobile.iPhone
         private readonly string localAddressBook = Path.Combine(FileSystem.PhoneDirectory, "AddressBook.sqlitedb");
         private readonly string localImages = Path.Combine(FileSystem.PhoneDirectory, "AddressBookImages.sqlitedb");
 
-        private static readonly string[] PersonColumns = { "First", "Last", "Middle", "FirstPhonetic", "MiddlePhonetic", "LastPhonetic", "Nickname", "Suffix", "Prefix", "Organization", "Department", "JobTitle", "Note", "Kind", "Birthday", "CreationDate", "ModificationDate", "CompositeNameFallback" };
+        private static readonly string[] PersonColumns = { "First", "Last", "Middle", "FirstPhonetic", "MiddlePhonetic", "LastPhonetic",
+            "Nickname", "Suffix", "Prefix", "Organization", "Department", "JobTitle", "Note", "Kind", "Birthday", "CreationDate",
+            "ModificationDate", "CompositeNameFallback" };
 
         /// <summary>
         /// Takes the phone's address book into the local copy and opens it (an address book that
@@ -109,7 +111,8 @@ namespace PriviZo.Mobile.iPhone
         /// <summary>The phone's address book tables: persons, their numbers and other multi-values with their labels, and groups.</summary>
         private bool CreateDB(SQLiteConnection conn)
         {
-            string sql = "CREATE TABLE IF NOT EXISTS ABPerson (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, " + string.Join(", ", PersonColumns.Select(c => c + (c == "Kind" ? " INTEGER" : c.EndsWith("Date") || c == "Birthday" ? " REAL" : " TEXT"))) + ");" +
+            string sql = "CREATE TABLE IF NOT EXISTS ABPerson (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, " + string.Join(", ",
+                PersonColumns.Select(c => c + (c == "Kind" ? " INTEGER" : c.EndsWith("Date") || c == "Birthday" ? " REAL" : " TEXT"))) + ");" +
                 "CREATE TABLE IF NOT EXISTS ABMultiValue (UID INTEGER PRIMARY KEY, record_id INTEGER, property INTEGER, identifier INTEGER, label INTEGER, value TEXT);" +
                 "CREATE TABLE IF NOT EXISTS ABMultiValueLabel (value TEXT UNIQUE);" +
                 "CREATE TABLE IF NOT EXISTS ABGroup (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, Name TEXT);" +
@@ -164,9 +167,11 @@ namespace PriviZo.Mobile.iPhone
                 {
                     ID = id, GroupName = GetValue<string>(row["GroupName"], string.Empty),
                     FirstName = GetValue<string>(row["First"], string.Empty), LastName = GetValue<string>(row["Last"], string.Empty), MiddleName = GetValue<string>(row["Middle"], string.Empty),
-                    FirstPhonetic = GetValue<string>(row["FirstPhonetic"], string.Empty), MiddlePhonetic = GetValue<string>(row["MiddlePhonetic"], string.Empty), LastPhonetic = GetValue<string>(row["LastPhonetic"], string.Empty),
+                    FirstPhonetic = GetValue<string>(row["FirstPhonetic"], string.Empty), MiddlePhonetic = GetValue<string>(row["MiddlePhonetic"], string.Empty),
+                    LastPhonetic = GetValue<string>(row["LastPhonetic"], string.Empty),
                     NickName = GetValue<string>(row["Nickname"], string.Empty), Suffix = GetValue<string>(row["Suffix"], string.Empty), Prefix = GetValue<string>(row["Prefix"], string.Empty),
-                    Organization = GetValue<string>(row["Organization"], string.Empty), Department = GetValue<string>(row["Department"], string.Empty), JobTitle = GetValue<string>(row["JobTitle"], string.Empty),
+                    Organization = GetValue<string>(row["Organization"], string.Empty), Department = GetValue<string>(row["Department"], string.Empty),
+                    JobTitle = GetValue<string>(row["JobTitle"], string.Empty),
                     Note = GetValue<string>(row["Note"], string.Empty), Kind = GetValue<int>(row["Kind"], 0), CompositeNameFallback = GetValue<string>(row["CompositeNameFallback"], string.Empty),
                     Birthday = ToDate(row["Birthday"]), CreationTime = ToDate(row["CreationDate"]), LastModificationTime = ToDate(row["ModificationDate"])
                 };
@@ -189,17 +194,19 @@ namespace PriviZo.Mobile.iPhone
 
         private static DateTime? ToDate(object value)
         {
-            return value == null || value is DBNull ? (DateTime?)null : new DateTime(2001, 1, 1).AddSeconds(Convert.ToDouble(value));
+            return value == null || value is DBNull ? (DateTime?)null : PhoneDatabase.Epoch.AddSeconds(Convert.ToDouble(value));
         }
 
         private static object FromDate(DateTime? value)
         {
-            return value.HasValue ? (object)(value.Value - new DateTime(2001, 1, 1)).TotalSeconds : null;
+            return value.HasValue ? (object)(value.Value - PhoneDatabase.Epoch).TotalSeconds : null;
         }
 
         private object[] PersonValues(ContactPerson p)
         {
-            return new object[] { p.FirstName, p.LastName, p.MiddleName, p.FirstPhonetic, p.MiddlePhonetic, p.LastPhonetic, p.NickName, p.Suffix, p.Prefix, p.Organization, p.Department, p.JobTitle, p.Note, p.Kind, FromDate(p.Birthday), FromDate(p.CreationTime ?? DateTime.Now), FromDate(DateTime.Now), p.CompositeNameFallback };
+            return new object[] { p.FirstName, p.LastName, p.MiddleName, p.FirstPhonetic, p.MiddlePhonetic, p.LastPhonetic, p.NickName, p.Suffix,
+                p.Prefix, p.Organization, p.Department, p.JobTitle, p.Note, p.Kind, FromDate(p.Birthday), FromDate(p.CreationTime ?? DateTime.Now),
+                FromDate(DateTime.Now), p.CompositeNameFallback };
         }
 
         /// <summary>Adds the person with its properties, group and photo; its ID is set to the new row's.</summary>
@@ -225,7 +232,8 @@ namespace PriviZo.Mobile.iPhone
 
         private bool DeletePerson(ContactPerson person, SQLiteConnection conn, SQLiteTransaction tran)
         {
-            using (SQLiteCommand cmd = Command(conn, "DELETE FROM ABMultiValue WHERE record_id = @p0; DELETE FROM ABGroupMembers WHERE member_id = @p0; DELETE FROM ABPerson WHERE ROWID = @p0", person.ID))
+            using (SQLiteCommand cmd = Command(conn, "DELETE FROM ABMultiValue WHERE record_id = @p0; " +
+                "DELETE FROM ABGroupMembers WHERE member_id = @p0; DELETE FROM ABPerson WHERE ROWID = @p0", person.ID))
                 if (cmd.ExecuteNonQuery() == 0) return false;
             bool hadPhoto = m_image != null && m_image.DeletePhoto(person.ID);
             return tran != null || Changed(hadPhoto);
@@ -242,7 +250,9 @@ namespace PriviZo.Mobile.iPhone
                     using (SQLiteCommand cmd = Command(conn, "INSERT OR IGNORE INTO ABMultiValueLabel (value) VALUES (@p0); SELECT ROWID FROM ABMultiValueLabel WHERE value = @p0", property.LabelKey))
                         label = Convert.ToInt32(cmd.ExecuteScalar());
                 }
-                using (SQLiteCommand cmd = Command(conn, "INSERT INTO ABMultiValue (record_id, property, identifier, label, value) VALUES (@p0, @p1, @p2, @p3, @p4); SELECT last_insert_rowid()", person.ID, (int)property.Property, property.Identifier, label, property.Value?.ToString()))
+                using (SQLiteCommand cmd = Command(conn, "INSERT INTO ABMultiValue (record_id, property, identifier, label, value) " +
+                    "VALUES (@p0, @p1, @p2, @p3, @p4); SELECT last_insert_rowid()", person.ID, (int)property.Property, property.Identifier, label,
+                    property.Value?.ToString()))
                     property.UID = Convert.ToInt32(cmd.ExecuteScalar());
             }
             if (!string.IsNullOrEmpty(person.GroupName))
@@ -265,7 +275,8 @@ namespace PriviZo.Mobile.iPhone
         {
             if (refresh) ReloadContact(false);
             Dictionary<string, string> names = new Dictionary<string, string>();
-            DataTable table = ExecuteQuery("SELECT v.value, TRIM(IFNULL(p.Last, '') || ' ' || IFNULL(p.First, '')) AS Name FROM ABMultiValue v JOIN ABPerson p ON p.ROWID = v.record_id WHERE v.property = @p0", addressBookConn, (int)PropertyTypes.PhoneNumber);
+            DataTable table = ExecuteQuery("SELECT v.value, TRIM(IFNULL(p.Last, '') || ' ' || IFNULL(p.First, '')) AS Name FROM ABMultiValue v JOIN " +
+                "ABPerson p ON p.ROWID = v.record_id WHERE v.property = @p0", addressBookConn, (int)PropertyTypes.PhoneNumber);
             foreach (DataRow row in table.Rows) names[Digits(row[0].ToString())] = row[1].ToString();
             return names;
         }

@@ -26,11 +26,16 @@ namespace PriviZo.Mobile.iPhone
                 if (calendarConn != null) return calendarConn;
                 calendarConn = PhoneDatabase.Open(this, CalendarFile, ref mstrCalendarTempDB, DataTransfer);
                 using (SQLiteCommand cmd = PhoneDatabase.Command(calendarConn,
-                    "CREATE TABLE IF NOT EXISTS Calendar (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, title TEXT, flags INTEGER, color TEXT, color_is_display INTEGER, store_id INTEGER, hidden INTEGER);" +
-                    "CREATE TABLE IF NOT EXISTS Event (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, summary TEXT, location TEXT, description TEXT, start_date REAL, start_tz TEXT, end_date REAL, all_day INTEGER, calendar_id INTEGER, orig_event_id INTEGER, orig_start_date REAL);" +
-                    "CREATE TABLE IF NOT EXISTS Recurrence (ROWID INTEGER PRIMARY KEY, frequency INTEGER, interval INTEGER, week_start INTEGER, count INTEGER, cached_end_date REAL, specifier TEXT, by_month_months INTEGER, event_id INTEGER);" +
+                    "CREATE TABLE IF NOT EXISTS Calendar (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, title TEXT, flags INTEGER, color TEXT, " +
+                        "color_is_display INTEGER, store_id INTEGER, hidden INTEGER);" +
+                    "CREATE TABLE IF NOT EXISTS Event (ROWID INTEGER PRIMARY KEY AUTOINCREMENT, summary TEXT, location TEXT, description TEXT, " +
+                        "start_date REAL, start_tz TEXT, end_date REAL, all_day INTEGER, calendar_id INTEGER, orig_event_id INTEGER, " +
+                        "orig_start_date REAL);" +
+                    "CREATE TABLE IF NOT EXISTS Recurrence (ROWID INTEGER PRIMARY KEY, frequency INTEGER, interval INTEGER, week_start INTEGER, " +
+                        "count INTEGER, cached_end_date REAL, specifier TEXT, by_month_months INTEGER, event_id INTEGER);" +
                     "CREATE TABLE IF NOT EXISTS Alarm (ROWID INTEGER PRIMARY KEY, trigger INTEGER, event_id INTEGER);" +
-                    "CREATE TABLE IF NOT EXISTS OccurrenceCache (day REAL, event_id INTEGER, calendar_id INTEGER, store_id INTEGER, occurrence_date REAL, occurrence_start_date REAL, occurrence_end_date REAL);"))
+                    "CREATE TABLE IF NOT EXISTS OccurrenceCache (day REAL, event_id INTEGER, calendar_id INTEGER, store_id INTEGER, " +
+                        "occurrence_date REAL, occurrence_start_date REAL, occurrence_end_date REAL);"))
                     cmd.ExecuteNonQuery();
                 return calendarConn;
             }
@@ -87,8 +92,10 @@ namespace PriviZo.Mobile.iPhone
         private List<CalendarEventEntity> SelectEventList(string sql, params object[] values)
         {
             DataTable events = PhoneDatabase.Query(Connection, sql, values);
-            Dictionary<long, DataRow> rules = PhoneDatabase.Query(Connection, "SELECT * FROM Recurrence").Rows.Cast<DataRow>().GroupBy(r => Convert.ToInt64(r["event_id"])).ToDictionary(g => g.Key, g => g.First());
-            Dictionary<long, long> alarms = PhoneDatabase.Query(Connection, "SELECT event_id, trigger FROM Alarm").Rows.Cast<DataRow>().GroupBy(r => Convert.ToInt64(r["event_id"])).ToDictionary(g => g.Key, g => Convert.ToInt64(g.First()["trigger"]));
+            Dictionary<long, DataRow> rules = PhoneDatabase.Query(Connection, "SELECT * FROM Recurrence").Rows.Cast<DataRow>()
+                .GroupBy(r => Convert.ToInt64(r["event_id"])).ToDictionary(g => g.Key, g => g.First());
+            Dictionary<long, long> alarms = PhoneDatabase.Query(Connection, "SELECT event_id, trigger FROM Alarm").Rows.Cast<DataRow>()
+                .GroupBy(r => Convert.ToInt64(r["event_id"])).ToDictionary(g => g.Key, g => Convert.ToInt64(g.First()["trigger"]));
             List<CalendarEventEntity> list = new List<CalendarEventEntity>();
             foreach (DataRow row in events.Rows)
             {
@@ -98,7 +105,8 @@ namespace PriviZo.Mobile.iPhone
                     ID = (int)id, Name = row["summary"].ToString(), Location = row["location"].ToString(), Description = row["description"].ToString(),
                     Start = Time(row["start_date"]), End = Time(row["end_date"]), TimeZone = row["start_tz"] is DBNull ? "_float" : row["start_tz"].ToString(),
                     IsAllDay = !(row["all_day"] is DBNull) && Convert.ToInt32(row["all_day"]) != 0, CalendarID = row["calendar_id"] is DBNull ? 0 : Convert.ToInt32(row["calendar_id"]),
-                    OrigEventID = row["orig_event_id"] is DBNull ? 0 : Convert.ToInt32(row["orig_event_id"]), OrigStartDate = row["orig_start_date"] is DBNull ? 0 : Convert.ToInt64(row["orig_start_date"])
+                    OrigEventID = row["orig_event_id"] is DBNull ? 0 : Convert.ToInt32(row["orig_event_id"]),
+                        OrigStartDate = row["orig_start_date"] is DBNull ? 0 : Convert.ToInt64(row["orig_start_date"])
                 };
                 entity.OccurrenceDay = events.Columns.Contains("occurrence_start_date") && !(row["occurrence_start_date"] is DBNull) ? Time(row["occurrence_start_date"]).Date : entity.Start.Date;
                 DataRow rule;
@@ -156,7 +164,8 @@ namespace PriviZo.Mobile.iPhone
             DateTime occurrence = eEntity.Start;
             for (int n = 0; occurrence <= last && (eEntity.RepeatCount <= 0 || n < eEntity.RepeatCount); n++)
             {
-                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO OccurrenceCache (day, event_id, calendar_id, store_id, occurrence_date, occurrence_start_date, occurrence_end_date) VALUES (@p0, @p1, @p2, 1, @p3, @p3, @p4)",
+                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO OccurrenceCache (day, event_id, calendar_id, store_id, " +
+                    "occurrence_date, occurrence_start_date, occurrence_end_date) VALUES (@p0, @p1, @p2, 1, @p3, @p3, @p4)",
                     Seconds(occurrence.Date), eEntity.ID, eEntity.CalendarID, Seconds(occurrence), Seconds(occurrence + length)))
                     cmd.ExecuteNonQuery();
                 if (unit == 0) break;
@@ -171,7 +180,8 @@ namespace PriviZo.Mobile.iPhone
             using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "DELETE FROM Recurrence WHERE event_id = @p0", eEntity.ID)) cmd.ExecuteNonQuery();
             if (eEntity.Repeat == RepeatTypes.None) return;
             object end = eEntity.RepeatForever || eEntity.EndRepeatDate == DateTime.MinValue ? null : (object)Seconds(eEntity.EndRepeatDate);
-            using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Recurrence (frequency, interval, week_start, count, cached_end_date, specifier, by_month_months, event_id) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
+            using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Recurrence (frequency, interval, week_start, count, " +
+                "cached_end_date, specifier, by_month_months, event_id) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
                 (int)eEntity.Repeat / 10, (int)eEntity.Repeat % 10, eEntity.WeekStart, eEntity.RepeatCount, end, eEntity.Specifier, eEntity.By_month_months, eEntity.ID))
                 cmd.ExecuteNonQuery();
         }
@@ -193,7 +203,8 @@ namespace PriviZo.Mobile.iPhone
             {
                 CalendarDTO dto = list[i];
                 DateTime start = dto.StartDate ?? DateTime.Now, end = dto.EndDate ?? start;
-                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Event (summary, location, description, start_date, start_tz, end_date, all_day, calendar_id) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7); SELECT last_insert_rowid()",
+                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Event (summary, location, description, start_date, " +
+                    "start_tz, end_date, all_day, calendar_id) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7); SELECT last_insert_rowid()",
                     dto.Summary, dto.Location, dto.Description, Seconds(start), dto.StartTimeZone, Seconds(end), dto.IsAllDay ? 1 : 0, calendarId))
                     dto.Rowid = Convert.ToInt32(cmd.ExecuteScalar());
                 InsertOccurrenceCache(new CalendarEventEntity { ID = dto.Rowid, Start = start, End = end, CalendarID = calendarId });
@@ -217,7 +228,9 @@ namespace PriviZo.Mobile.iPhone
                     Name = eEntity.Name, Location = eEntity.Location, Description = eEntity.Description, Start = eEntity.Start, End = eEntity.End,
                     TimeZone = eEntity.TimeZone, IsAllDay = eEntity.IsAllDay, CalendarID = eEntity.CalendarID, OrigEventID = eEntity.ID, OrigStartDate = (long)Seconds(date)
                 };
-                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Event (summary, location, description, start_date, start_tz, end_date, all_day, calendar_id, orig_event_id, orig_start_date) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9); SELECT last_insert_rowid()",
+                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Event (summary, location, description, start_date, " +
+                    "start_tz, end_date, all_day, calendar_id, orig_event_id, orig_start_date) VALUES " +
+                    "(@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9); SELECT last_insert_rowid()",
                     copy.Name, copy.Location, copy.Description, Seconds(copy.Start), copy.TimeZone, Seconds(copy.End), copy.IsAllDay ? 1 : 0, copy.CalendarID, copy.OrigEventID, copy.OrigStartDate))
                     copy.ID = Convert.ToInt32(cmd.ExecuteScalar());
                 copy.Repeat = RepeatTypes.None;
@@ -225,7 +238,8 @@ namespace PriviZo.Mobile.iPhone
                 Changed();
                 return true;
             }
-            using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Event SET summary = @p0, location = @p1, description = @p2, start_date = @p3, start_tz = @p4, end_date = @p5, all_day = @p6, calendar_id = @p7 WHERE ROWID = @p8",
+            using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Event SET summary = @p0, location = @p1, description = @p2, " +
+                "start_date = @p3, start_tz = @p4, end_date = @p5, all_day = @p6, calendar_id = @p7 WHERE ROWID = @p8",
                 eEntity.Name, eEntity.Location, eEntity.Description, Seconds(eEntity.Start), eEntity.TimeZone, Seconds(eEntity.End), eEntity.IsAllDay ? 1 : 0, eEntity.CalendarID, eEntity.ID))
                 if (cmd.ExecuteNonQuery() == 0) return false;
             WriteRecurrence(eEntity);

@@ -104,15 +104,15 @@ namespace PriviZo.Mobile.iPhone
             SortedList<int, Image> images = new SortedList<int, Image>();
             using (SQLiteCommand cmd = new SQLiteCommand(sql, conn))
             {
-            cmd.Parameters.AddWithValue("@format", (int)type);
-            using (SQLiteDataReader reader = cmd.ExecuteReader())
-            {
-                while (reader.Read())
+                cmd.Parameters.AddWithValue("@format", (int)type);
+                using (SQLiteDataReader reader = cmd.ExecuteReader())
                 {
-                    Image image = ToImage(reader);
-                    if (image != null) images[Convert.ToInt32(reader["record_id"])] = image;
+                    while (reader.Read())
+                    {
+                        Image image = ToImage(reader);
+                        if (image != null) images[Convert.ToInt32(reader["record_id"])] = image;
+                    }
                 }
-            }
             }
             return images;
         }

@@ -34,7 +34,8 @@ namespace PriviZo.Mobile.iPhone
                 smsConn = PhoneDatabase.Open(this, SmsDBFileName, ref mstrSmsTempDB, DataTransfer);
                 if (HasTable("msg_group"))
                 {
-                    m_NeedRepairCount = PhoneDatabase.Query(smsConn, "SELECT 1 FROM msg_group g WHERE g.unread_count <> (SELECT COUNT(*) FROM message m WHERE m.group_id = g.ROWID AND NOT read(m.flags))").Rows.Count > 0;
+                    m_NeedRepairCount = PhoneDatabase.Query(smsConn, "SELECT 1 FROM msg_group g WHERE g.unread_count <> (SELECT COUNT(*) FROM " +
+                        "message m WHERE m.group_id = g.ROWID AND NOT read(m.flags))").Rows.Count > 0;
                     m_NeedRepairGroup = PhoneDatabase.Query(smsConn, "SELECT 1 FROM message m WHERE m.group_id NOT IN (SELECT ROWID FROM msg_group)").Rows.Count > 0;
                 }
                 return smsConn;
@@ -59,7 +60,8 @@ namespace PriviZo.Mobile.iPhone
         {
             if (lstAddress == null || lstAddress.Count == 0) return GetMessagesBySQL("select ROWID,address,date,text,flags from [message] where 0");
             string list = string.Join(",", lstAddress.Select((a, i) => "@p" + i));
-            string sql = "select ROWID,address,date,text,flags from [message] where address in (" + list + ")" + (string.IsNullOrEmpty(condition) ? "" : " and (" + condition + ")") + " order by ROWID desc";
+            string sql = "select ROWID,address,date,text,flags from [message] where address in " +
+                "(" + list + ")" + (string.IsNullOrEmpty(condition) ? "" : " and (" + condition + ")") + " order by ROWID desc";
             return PhoneDatabase.Query(Connection, sql, lstAddress.Cast<object>().ToArray());
         }
 

@@ -7,7 +7,7 @@ namespace PriviZo.Mobile.iPhone
 		#region Constructors
 
 		/// <summary>
-		/// Sets only the name. Type keeps its default value, and both lists stay null.
+		/// Sets only the name and the header size. Type keeps its default value, and both lists stay null.
 		/// </summary>
 		public iPodDataSet(bool isbe)
 			: base (isbe)

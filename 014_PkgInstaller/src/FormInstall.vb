@@ -1,5 +1,4 @@
 Imports nd.SDT
-Imports Microsoft.Win32
 
 Public Class InstallForm
 

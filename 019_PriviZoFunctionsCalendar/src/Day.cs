@@ -98,9 +98,6 @@ namespace PriviZo.Functions.Calendar
             m_font = new Font(m_calendar.Font.FontFamily.Name, 8.25F, FontStyle.Regular);
         }
 
-        /// <summary>
-        /// Disposing before the region exists throws NullReferenceException.
-        /// </summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

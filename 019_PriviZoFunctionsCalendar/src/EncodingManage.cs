@@ -3,9 +3,10 @@ using System.Windows.Forms;
 namespace PriviZo.Functions.Calendar
 {
     /// <summary>
-    /// Declares no members, so instances carry no state.
+    /// Decodes and encodes a vCalendar value as its parameters say (quoted-printable, charset);
+    /// its members stand in vCalendar.2.cs.
     /// </summary>
-    public static partial class EncodingManage
+    public partial class EncodingManage
     {
     }
 }

@@ -120,9 +120,6 @@ namespace PriviZo.Functions.Calendar
             }
         }
         #region IDisposable Members
-        /// <summary>
-        /// Needs m_region set first, otherwise it throws NullReferenceException.
-        /// </summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

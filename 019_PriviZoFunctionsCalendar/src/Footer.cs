@@ -75,9 +75,6 @@ namespace PriviZo.Functions.Calendar
 
         #region IDisposable Members
 
-        /// <summary>
-        /// m_region must have been built, or this throws NullReferenceException.
-        /// </summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

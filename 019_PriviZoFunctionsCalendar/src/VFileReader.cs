@@ -3,9 +3,9 @@ using System.Globalization;
 namespace PriviZo.Functions.Calendar
 {
     /// <summary>
-    /// Declares no members, so instances carry no state.
+    /// Reads and writes vCalendar files; its members stand in vCalendar.2.cs.
     /// </summary>
-    public static partial class VFileReader
+    public partial class VFileReader
     {
     }
 }

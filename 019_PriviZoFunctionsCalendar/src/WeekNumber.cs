@@ -80,9 +80,6 @@ namespace PriviZo.Functions.Calendar
 
         #region IDisposable Members
 
-        /// <summary>
-        /// m_region must exist before disposal, otherwise it throws NullReferenceException.
-        /// </summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

@@ -182,9 +182,6 @@ namespace PriviZo.Functions.Calendar
 
         #region IDisposable Members
 
-        /// <summary>
-        /// Disposing before the region is built throws NullReferenceException.
-        /// </summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

@@ -65,7 +65,7 @@ namespace PriviZo.Functions.Calendar
         }
     }
 
-    public static partial class VFileReader
+    public partial class VFileReader
     {
         /// <summary>
         /// The events of a vCalendar file, one vCalendar each (BEGIN:VEVENT to END:VEVENT): lines
@@ -122,11 +122,12 @@ namespace PriviZo.Functions.Calendar
         }
     }
 
-    public static partial class EncodingManage
+    public partial class EncodingManage
     {
         private static bool QuotedPrintable(string[] parameters)
         {
-            return parameters != null && parameters.Any(p => p.Equals("ENCODING=QUOTED-PRINTABLE", StringComparison.OrdinalIgnoreCase) || p.Equals("QUOTED-PRINTABLE", StringComparison.OrdinalIgnoreCase));
+            return parameters != null && parameters.Any(p => p.Equals("ENCODING=QUOTED-PRINTABLE", StringComparison.OrdinalIgnoreCase) ||
+                p.Equals("QUOTED-PRINTABLE", StringComparison.OrdinalIgnoreCase));
         }
 
         /// <summary>The character set that the parameters name (CHARSET=…), UTF-8 where none.</summary>

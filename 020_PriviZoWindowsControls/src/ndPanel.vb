@@ -30,7 +30,7 @@ Public Class ndPanel
  System.ComponentModel.Description("需要显示的背景图片")> _
     Public Property ndBackgroundImage() As Image
 
-    Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Invalidate()
     End Sub
 End Class

@@ -23,7 +23,7 @@ System.ComponentModel.Category("PriviZo 属性")> _
     Public Property ndBackgroundImage() As Image
 #End Region
 #Region "事件"
-    Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Invalidate()
     End Sub
 #End Region

@@ -115,7 +115,7 @@ Public Class ndTabSelector
     End Sub
 
 
-    Private Sub ndTabSelector_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ndTabSelector_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Click
         ' A click only ever sets Checked to True, so unchecking is left to code.
         Me.Checked = True
     End Sub

@@ -82,7 +82,8 @@ namespace PriviZo.Functions.Photos
                 else
                 {
                     e.Graphics.DrawRectangle(Pens.Gray, button.Location);
-                    TextRenderer.DrawText(e.Graphics, button.Text, this.Font, button.Location, Color.White, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak);
+                    TextRenderer.DrawText(e.Graphics, button.Text, this.Font, button.Location, Color.White,
+                        TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak);
                 }
             }
         }

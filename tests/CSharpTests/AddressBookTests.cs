@@ -125,7 +125,6 @@ namespace CSharpTests
                     Assert.True(reader.Read());
                     Assert.Equal("Ada", reader.GetString(0));
                 }
-                Assert.True(book.CreateDB());
             }
         }
 

@@ -123,8 +123,10 @@ namespace CSharpTests
         [Fact]
         public void BookmarksFindThePhonesDatabaseAndLogSQLitesMessages()
         {
+            Directory.CreateDirectory(PhonePath("/var/mobile/Library/Safari"));
+            File.WriteAllText(PhonePath("/var/mobile/Library/Safari/Bookmarks.db"), "bookmarks");
             BookMarksDBase bookmarks = new BookMarksDBase();
-            Assert.Equal(PhonePath("/var/mobile/Library/Safari/Bookmarks.db"), Forms.Field<string>(bookmarks, "BookmarkDBPath"));
+            Assert.Equal("bookmarks", File.ReadAllText(Forms.Field<string>(bookmarks, "BookmarkDBPath")));
             using (StringWriter log = new StringWriter())
             using (TextWriterTraceListener listener = new TextWriterTraceListener(log))
             {

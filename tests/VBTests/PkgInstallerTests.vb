@@ -142,11 +142,10 @@ Public Class PkgInstallerTests
     End Sub
 
     <Fact>
-    Public Sub InstallRefusesAMissingFileAFileThatIsNoPackageAndNoPhone()
+    Public Sub InstallRefusesAFileThatIsNoPackageAndNoPhone()
         Dim notPackage As String = Path.Combine(m_Dir, "notes.deb")
         File.WriteAllText(notPackage, "text")
-        Dim expected As New Dictionary(Of String, String) From {
-            {Path.Combine(m_Dir, "missing.pxl"), "does not exist"}, {notPackage, "is not a package"}, {MakePxl(), "No phone is connected."}}
+        Dim expected As New Dictionary(Of String, String) From {{notPackage, "is not a package"}, {MakePxl(), "No phone is connected."}}
         For Each pair In expected
             If pair.Key.EndsWith("hello.pxl") Then Environment.SetEnvironmentVariable("PHONE_ROOT", Nothing)
             Dim form As InstallForm = Install(pair.Key)

@@ -1,5 +1,6 @@
 using System.IO;
-using Stubs;
+using System.Linq;
+using nd.SDT;
 
 namespace PriviZo.Utility
 {
@@ -15,21 +16,22 @@ namespace PriviZo.Utility
             this.function = function;
         }
 
+        /// <summary>Whether the phone has a file (not a folder) at the path.</summary>
         public bool Exists(string phonePath)
         {
-            return File.Exists(PhoneFolder.Map(phonePath));
+            using (Command phone = new Command())
+                return phone.GetFiles(Path.GetDirectoryName(phonePath)).Contains(Path.GetFileName(phonePath));
         }
 
         public void Delete(string phonePath)
         {
-            File.Delete(PhoneFolder.Map(phonePath));
+            using (Command phone = new Command()) phone.DeleteFile(phonePath);
         }
 
         /// <summary>Removes the folder with all in it; nothing where there is no such folder.</summary>
         public void DeleteDirectory(string phonePath)
         {
-            string folder = PhoneFolder.Map(phonePath);
-            if (Directory.Exists(folder)) Directory.Delete(folder, true);
+            using (Command phone = new Command()) phone.DeleteDirectory(phonePath);
         }
 
         public override string ToString()

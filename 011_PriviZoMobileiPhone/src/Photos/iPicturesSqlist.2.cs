@@ -83,7 +83,8 @@ namespace PriviZo.Mobile.iPhone.Photos
             {
                 iPictures pic = Upload(phone, file, NextName(phone, IsScreenshot(file) ? ".PNG" : ".JPG"));
                 string directory = pic.directory.Substring(MediaFolder.Length);
-                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Photo (type, title, captureTime, width, height, directory, filename, recordModDate) VALUES (0, @p0, @p1, @p2, @p3, @p4, @p5, @p6); SELECT last_insert_rowid()",
+                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "INSERT INTO Photo (type, title, captureTime, width, height, " +
+                    "directory, filename, recordModDate) VALUES (0, @p0, @p1, @p2, @p3, @p4, @p5, @p6); SELECT last_insert_rowid()",
                     Path.GetFileNameWithoutExtension(file), (long)(DateTime.Now - PhoneDatabase.Epoch).TotalSeconds, pic.width, pic.height, directory, pic.filename, DateTime.Now))
                     Fill(pic, Convert.ToInt32(cmd.ExecuteScalar()));
                 ListOf(pic.filename).Add(pic);
@@ -113,7 +114,8 @@ namespace PriviZo.Mobile.iPhone.Photos
             using (Command phone = new Command())
             {
                 iPictures edited = Upload(phone, localPath, pic.PiciPath);
-                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Photo SET width = @p0, height = @p1, recordModDate = @p2 WHERE primaryKey = @p3", edited.width, edited.height, DateTime.Now, pic.primaryKey))
+                using (SQLiteCommand cmd = PhoneDatabase.Command(Connection, "UPDATE Photo SET width = @p0, height = @p1, recordModDate = @p2 " +
+                    "WHERE primaryKey = @p3", edited.width, edited.height, DateTime.Now, pic.primaryKey))
                     cmd.ExecuteNonQuery();
                 Fill(edited, pic.primaryKey);
                 Replace(pic, edited);

@@ -54,9 +54,6 @@ namespace PriviZo.Functions.Calendar
             m_font = new Font(m_calendar.Font.FontFamily.Name, 8.25f, FontStyle.Regular);
         }
 
-        /// <summary>
-        /// Requires m_region to be set before disposal.
-        /// </summary>
         public void Dispose() 
         {  
             if (m_region != null) m_region.Dispose();  

@@ -63,9 +63,6 @@ namespace PriviZo.Functions.Calendar
             m_font = new Font(m_calendar.Font.FontFamily.Name, 8.25f, FontStyle.Regular);
         }
 
-        /// <summary>
-        /// Needs m_region to be set first; calling it before layout throws on null.
-        /// </summary>
         public void Dispose() 
         {  
             if (m_region != null) m_region.Dispose();  

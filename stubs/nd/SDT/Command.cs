@@ -55,6 +55,15 @@ namespace nd.SDT
             return true;
         }
 
+        /// <summary>Deletes a phone folder with all in it; false where the phone has no such folder.</summary>
+        public bool DeleteDirectory(string phonePath)
+        {
+            string local = PhoneFolder.Map(phonePath);
+            if (!Directory.Exists(local)) return false;
+            Directory.Delete(local, true);
+            return true;
+        }
+
         /// <summary>The names of the files in a phone folder; none where the phone has no such folder.</summary>
         public string[] GetFiles(string phoneFolder)
         {
