@@ -86,6 +86,24 @@ namespace CSharpTests
         }
 
         [Fact]
+        public void PurgeLeavesRowAndFileWhenBusyOrWhenTheRowIsNotDeleted()
+        {
+            MakeNews(Tuple.Create(20, false), Tuple.Create(20, true));
+            RssFileManage files = new RssFileManage { oldDays = 10 };
+            StaticCheckClass.isDeleteUncheck = true;
+            StaticCheckClass.isLoading = true;
+            files.DeleteFilesComplete();
+            Assert.Equal(new[] { 1, 2 }, Left("NewsInfo"));
+            Assert.True(File.Exists(PhonePath("/var/mobile/Library/RssNews2/news1.html")));
+            StaticCheckClass.isLoading = false;
+            RssDB.Instance.RunSql("CREATE TRIGGER kept BEFORE DELETE ON NewsInfo BEGIN SELECT RAISE(ABORT, 'kept'); END", null, false);
+            files.DeleteFilesComplete();
+            Assert.False(StaticCheckClass.isLoading);
+            Assert.Equal(new[] { 1, 2 }, Left("NewsInfo"));
+            Assert.True(File.Exists(PhonePath("/var/mobile/Library/RssNews2/news0.html")));
+        }
+
+        [Fact]
         public void DeleteNewsInfoCoreAnswersDeletedKeptOrBusy()
         {
             MakeNews(Tuple.Create(1, false), Tuple.Create(1, true));
@@ -114,10 +132,11 @@ namespace CSharpTests
         }
 
         [Fact]
-        public void PathsAreTheCurrentUsers()
+        public void PathsAreTheCurrentUsersAndTheSettingsAreMade()
         {
             Assert.Equal("Applications/internetz/RssNews/" + Environment.UserName + "/", StaticCheckClass.LocalNewsDic);
             Assert.EndsWith(Environment.UserName + "/UserdefinedChannels.xml", StaticCheckClass.LocalUserDefineChannelPath);
+            Assert.NotNull(typeof(StaticCheckClass).Assembly.GetType("PriviZo.Functions.RssNews.Properties.Settings").GetProperty("Default").GetValue(null));
         }
 
         [Fact]

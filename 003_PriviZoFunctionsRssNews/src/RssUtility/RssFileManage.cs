@@ -52,7 +52,9 @@ namespace PriviZo.Functions.RssNews.RssUtility
             RssDB DB = RssDB.Instance;            
             ndFileHelper phoneFiles = new ndFileHelper(@"RssNews");
             InitProgress();
-            foreach (string str in this.GetExsitFilePath())
+            ArrayList paths = this.GetExsitFilePath();
+            int done = 0;
+            foreach (string str in paths)
             {
                 string filename = Path.GetFileName(str);
                 string newsbuff = @" select * from newsinfo where FullPath=@path";
@@ -77,7 +79,7 @@ namespace PriviZo.Functions.RssNews.RssUtility
                             }
                         }
 
-                        StaticCheckClass.ShowDeleteProgress(0);
+                        StaticCheckClass.ShowDeleteProgress(++done * 99 / paths.Count);
 
                         if ((sdr != null) && !sdr.IsClosed)
                         {
@@ -86,11 +88,6 @@ namespace PriviZo.Functions.RssNews.RssUtility
                     }
                 }
             }
-            if (this.DeleteFinish != null)
-            {
-                this.DeleteFinish();
-            }
-
             // Compares against dtLevel, not against the age of each row; any date that is oldDays
             // or more past it runs this pass.
             if (DateTime.Now.Subtract(this.dtLevel).Days >= this.oldDays)
@@ -117,10 +114,9 @@ namespace PriviZo.Functions.RssNews.RssUtility
                             string FullPath = (string)sdr["FullPath"];
                             try
                             {
-                                // Also deletes when the result is 2, which can only happen if the
-                                // delete-unchecked flag is set. Result 0 (kept) and 3 (busy) leave
-                                // the file in place.
-                                if (Results == 1 || (Results != 0 & StaticCheckClass.isDeleteUncheck))
+                                // Also deletes when the result is 2 and the delete-unchecked flag is
+                                // set. Result 0 (kept) and 3 (busy) leave the file in place.
+                                if (Results == 1 || (Results == 2 & StaticCheckClass.isDeleteUncheck))
                                 {
                                     if (IoHelper.Exists(FullPath))
                                     {
@@ -148,6 +144,10 @@ namespace PriviZo.Functions.RssNews.RssUtility
 
                 }
 
+            }
+            if (this.DeleteFinish != null)
+            {
+                this.DeleteFinish();
             }
             // Always reports 100% at the end, even when nothing was deleted.
             StaticCheckClass.ShowDeleteProgress(100);
@@ -219,8 +219,6 @@ namespace PriviZo.Functions.RssNews.RssUtility
 
             try
             {
-                // If RunSql throws, the reset below is skipped and isLoading stays true, so later
-                // calls return 3.
                 StaticCheckClass.isLoading = true;
                 DB.RunSql(s, param, false);
                 StaticCheckClass.isLoading = false;
@@ -228,6 +226,9 @@ namespace PriviZo.Functions.RssNews.RssUtility
             catch (Exception e)
             {
                 Trace.WriteLine(string.Concat(new object[] { "Delte Data Error in RssFileManage 840:", e.Message, " Occour Time:", DateTime.Now }));
+                // The row stays, and so does its file.
+                StaticCheckClass.isLoading = false;
+                Result = 0;
             }
             return Result;
         }
