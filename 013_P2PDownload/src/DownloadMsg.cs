@@ -19,6 +19,8 @@ namespace P2PDownload
         public event DoDownloadHandler OnDownloadHandler;
         private DownloadInfo _downInfo;
         private int _downFlag;        
+        /// <summary>Messages not yet handed on, in their order; the next tick hands on them all.</summary>
+        private System.Collections.Generic.Queue<DownloadInfo> _pending = new System.Collections.Generic.Queue<DownloadInfo>();
 
         /// <summary>
         /// A short one-shot timer delays the handler call until after WndProc has returned to the
@@ -39,9 +41,13 @@ namespace P2PDownload
         void timer_Tick(object sender, EventArgs e)
         {
             timer.Stop();
-            if (OnDownloadHandler != null)
+            while (_pending.Count > 0)
             {
-                OnDownloadHandler(_downInfo, _downFlag);
+                DownloadInfo info = _pending.Dequeue();
+                if (OnDownloadHandler != null)
+                {
+                    OnDownloadHandler(info, _downFlag);
+                }
             }
         }
 
@@ -74,7 +80,7 @@ namespace P2PDownload
                         // during message handling.
                         _downInfo = (DownloadInfo)Marshal.PtrToStructure(m.WParam, typeof(DownloadInfo));
                         _downFlag = m.LParam.ToInt32();
-                        
+                        _pending.Enqueue(_downInfo);
                         //处理消息
                         timer.Start();
                     }

@@ -33,8 +33,7 @@ namespace P2PDownload
 
         /// <summary>
         /// This flag is static, so every instance after the first successful init skips engine
-        /// setup. That includes creating its own message window, which leaves that instance's
-        /// _handleMsg at zero.
+        /// setup; each still makes its own message window.
         /// </summary>
         private static bool _init = false;        
 
@@ -202,11 +201,6 @@ namespace P2PDownload
         /// <returns>成功返回ture，失败返回false</returns>
         public bool InitP2p()
         {
-            //已经初始过不再初始化
-            if (_init)
-            {
-                return true;
-            }
             bool rtnVal = false;
             try
             {
@@ -218,6 +212,11 @@ namespace P2PDownload
                     _msg.OnDownloadHandler += new DoDownloadHandler(_msg_OnDownloadHandler);
                     _msg.Show();
                     _handleMsg = _msg.Handle;
+                }
+                //已经初始过不再初始化
+                if (_init)
+                {
+                    return true;
                 }
                 int port;
                 // Starts at ClientPort and steps by 2 to find a port with no listener. If every
@@ -273,6 +272,8 @@ namespace P2PDownload
             if (_msg != null)
             {
                 _msg.Close();
+                // A later InitP2p makes a new message window.
+                _msg = null;
             }
         }
 
@@ -730,13 +731,14 @@ namespace P2PDownload
 
         private int DoP2pDown(P2pTaskInfo info)
         {
-            // An old copy at the target path is unshared and queued for deletion. The deletion
-            // runs in the background, so it can still be in progress when the download starts.
+            // An old copy at the target path is unshared and deleted in the background; the
+            // download waits for it to go, as long as the deletion tries.
             if (File.Exists(info.SavePath))
             {
                 //处理共享文件存在的情况
                 StopSeed(info);
                 DeleteFile(info);
+                for (int wait = 0; wait < 20 && File.Exists(info.SavePath); wait++) Thread.Sleep(200);
             }
             // Passes FORCE_ALL, meaning every option flag is set, along with the message window
             // handle and a frequency of 1000.

@@ -139,9 +139,11 @@ namespace P2PDownload
             // Get the MIB table
             if (GetTcpTable(buffer, ref nEntries, false) != 0)
             {
-                // On this path the buffer is returned without being freed.
+                Marshal.FreeHGlobal(buffer);
                 return table;
             }
+            // No more rows than the table's own count, which can be fewer than the size allows.
+            nlength = Math.Min(nlength, Marshal.ReadInt32(buffer));
             table.TcpTables = new MIB_TCPROW[nlength];
 
             for (int i = 0; i < nlength; i++)
@@ -165,8 +167,6 @@ namespace P2PDownload
             }
 
             Marshal.FreeHGlobal(buffer);
-            // The count comes from the buffer size, not from the table's own count field, so extra
-            // rounding space can produce extra rows.
             table.dwNumEntries = nlength;
             return table;
         }
@@ -206,6 +206,7 @@ namespace P2PDownload
                 {
                     return false;
                 }
+                nlength = Math.Min(nlength, Marshal.ReadInt32(buffer));
 
                 for (int i = 0; i < nlength; i++)
                 {

@@ -5,6 +5,7 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
+using System.Runtime.InteropServices;
 using System.Threading;
 using System.Windows.Forms;
 using P2PDownload;
@@ -152,6 +153,50 @@ namespace CSharpTests
             Assert.DoesNotContain(DownloaderState.Downloading, States());
             Assert.Equal(DownloaderState.NeedToPrepare, p2p.P2pList[queued].State);
             Assert.False(File.Exists(Path.Combine(folder, "saved", "f5.bin.tq.dat")) || File.Exists(Path.Combine(folder, "saved", "f4.bin.tq.dat")));
+        }
+
+        [Fact]
+        public void ProgressReachesASecondInstanceAndAnInstanceInitializedAgain()
+        {
+            Serve(100000, 250000, 250000);
+            List<string> events = new List<string>();
+            P2PDownload.P2PDownload second = new P2PDownload.P2PDownload();
+            Assert.True(second.InitP2p());
+            second.DownFile(Task(0, events));
+            Assert.True(Forms.WaitFor(() => second.P2pList[1].State == DownloaderState.Finished));
+            second.DisposeP2p();
+            Assert.Contains(events, e => e.StartsWith("0:Downloading:") && !e.EndsWith(":0"));
+            p2p.DisposeP2p();
+            Assert.True(p2p.InitP2p());
+            p2p.DownFile(Task(1, events));
+            Assert.True(Forms.WaitFor(() => p2p.P2pList[1].State == DownloaderState.Finished));
+            Assert.Contains(events, e => e.StartsWith("1:Downloading:") && !e.EndsWith(":0"));
+        }
+
+        private class MessageWindow : DownloadMsg
+        {
+            public void Receive(int id)
+            {
+                IntPtr info = Marshal.AllocHGlobal(Marshal.SizeOf(typeof(DownloadInfo)));
+                Marshal.StructureToPtr(new DownloadInfo { nID = id }, info, false);
+                Message m = Message.Create(Handle, P2PInvoker.WM_DOWNMESSAGE, info, new IntPtr(P2PInvoker.DOWN_FLAG));
+                WndProc(ref m);
+                Marshal.FreeHGlobal(info);
+            }
+        }
+
+        [Fact]
+        public void EveryEngineMessageIsHandedOnThoughSeveralComeWithinOneTick()
+        {
+            List<int> handed = new List<int>();
+            using (MessageWindow window = new MessageWindow())
+            {
+                window.OnDownloadHandler += (info, flag) => handed.Add(info.nID);
+                window.Receive(1);
+                window.Receive(2);
+                Forms.WaitFor(() => false, 300);
+            }
+            Assert.Equal(new[] { 1, 2 }, handed);
         }
 
         [Fact]
