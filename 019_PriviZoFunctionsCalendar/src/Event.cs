@@ -77,6 +77,7 @@ namespace PriviZo.Functions.Calendar
             m_calendar = calendar;
             m_objEvent = e;
             m_textColor = m_calendar.EventFontColor;
+            m_font.Dispose();
             m_font = m_calendar.EventFont;
             m_textAlign = m_calendar.EventTextAlign;
             // Needs m_calendar.m_month to be set; the delegate is copied once, so later

@@ -127,9 +127,9 @@ namespace PriviZo.Functions.Calendar
             int monthArrowButtonWidth = 19;
             int yearArrowButtonWidth = 19, yearArrowButtonHeight = 21;
 
-            // Year buttons are 21 wide and 19 tall, placed 2 px below the top edge at each end.
-            m_prevYearBtnRect = new Rectangle(m_rect.X, m_rect.Y + 2, yearArrowButtonHeight, yearArrowButtonWidth);
-            m_nextYearBtnRect = new Rectangle(m_rect.X + m_rect.Width - yearArrowButtonHeight, m_rect.Y + 2, yearArrowButtonHeight, yearArrowButtonWidth);
+            // Year buttons are 19 wide and 21 tall, placed 2 px below the top edge at each end.
+            m_prevYearBtnRect = new Rectangle(m_rect.X, m_rect.Y + 2, yearArrowButtonWidth, yearArrowButtonHeight);
+            m_nextYearBtnRect = new Rectangle(m_rect.X + m_rect.Width - yearArrowButtonWidth, m_rect.Y + 2, yearArrowButtonWidth, yearArrowButtonHeight);
 
             // Month arrows sit just inside the year buttons, 19 wide, with 2 px of space above and
             // below.
@@ -156,8 +156,9 @@ namespace PriviZo.Functions.Calendar
                 StringFormat strFormat = new StringFormat();
                 strFormat.Alignment = StringAlignment.Center;
                 strFormat.LineAlignment = StringAlignment.Center;
-                g.DrawString(m_text, m_font, new SolidBrush(m_calendar.HeaderFont.Color),
-                    bounds, strFormat);
+                using (SolidBrush brush = new SolidBrush(m_calendar.HeaderFont.Color))
+                    g.DrawString(m_text, m_font, brush, bounds, strFormat);
+                strFormat.Dispose();
             }
             else
             {
@@ -175,9 +176,10 @@ namespace PriviZo.Functions.Calendar
                 // Centered across the text space with 10 px of extra width. For a space of 124 and
                 // text width 53+10=63, X is bounds.X+30.
                 m_textRect = new Rectangle(bounds.X + (bounds.Width - totalTextWidth) / 2,
-                        (bounds.Height - totalTextHeight) / 2,
+                        bounds.Y + (bounds.Height - totalTextHeight) / 2,
                         totalTextWidth, totalTextHeight);
             }
+            g.Dispose();
         }
 
         /// <summary>
@@ -203,6 +205,7 @@ namespace PriviZo.Functions.Calendar
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();
+            m_font.Dispose();
         }
 
         #endregion

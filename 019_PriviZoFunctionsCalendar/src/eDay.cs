@@ -104,6 +104,7 @@ namespace PriviZo.Functions.Calendar
             m_HeadColor = m_calendar.DayHeadBackColor;
             m_backColor = m_calendar.DayBackColor;
             m_textColor = m_calendar.DayFontColor;
+            m_font.Dispose();
             m_font = m_calendar.DayFont;
             m_textAlign = m_calendar.DayTextAlign;
         }

@@ -11,7 +11,7 @@ namespace PriviZo.Functions.Calendar
     {
         private ndMonthEvent m_calendar;
         /// <summary>
-        /// This 18 point Arial is replaced in the constructor by a bold 8.25 point font in the
+        /// This 18 point Arial is let go in the constructor for a bold 8.25 point font in the
         /// control's family.
         /// </summary>
         private Font m_font = new Font("Arial", 18F, FontStyle.Bold);
@@ -113,9 +113,9 @@ namespace PriviZo.Functions.Calendar
             int monthArrowButtonWidth = 19;
             int yearArrowButtonWidth = 19, yearArrowButtonHeight = 21;
 
-            // Year buttons are 21 wide and 19 tall at each end, 2 px down from the top.
-            m_prevYearBtnRect = new Rectangle(m_rect.X, m_rect.Y + 2, yearArrowButtonHeight, yearArrowButtonWidth);
-            m_nextYearBtnRect = new Rectangle(m_rect.X + m_rect.Width - yearArrowButtonHeight, m_rect.Y + 2, yearArrowButtonHeight, yearArrowButtonWidth);
+            // Year buttons are 19 wide and 21 tall at each end, 2 px down from the top.
+            m_prevYearBtnRect = new Rectangle(m_rect.X, m_rect.Y + 2, yearArrowButtonWidth, yearArrowButtonHeight);
+            m_nextYearBtnRect = new Rectangle(m_rect.X + m_rect.Width - yearArrowButtonWidth, m_rect.Y + 2, yearArrowButtonWidth, yearArrowButtonHeight);
 
             m_prevBtnRect = new Rectangle(m_rect.X + yearArrowButtonWidth, m_rect.Y + 2, monthArrowButtonWidth, m_rect.Height - 4);
             m_nextBtnRect = new Rectangle(m_rect.X + m_rect.Width - yearArrowButtonWidth - monthArrowButtonWidth, m_rect.Y + 2, monthArrowButtonWidth, m_rect.Height - 4);
@@ -140,8 +140,9 @@ namespace PriviZo.Functions.Calendar
                 StringFormat strFormat = new StringFormat();
                 strFormat.Alignment = StringAlignment.Center;
                 strFormat.LineAlignment = StringAlignment.Center;
-                g.DrawString(m_text, m_font, new SolidBrush(m_calendar.HeaderFont.Color),
-                    bounds, strFormat);
+                using (SolidBrush brush = new SolidBrush(m_calendar.HeaderFont.Color))
+                    g.DrawString(m_text, m_font, brush, bounds, strFormat);
+                strFormat.Dispose();
             }
             else
             {
@@ -159,9 +160,10 @@ namespace PriviZo.Functions.Calendar
                 // Text of width 80+10 in a 224 space starts 67 px in; any odd pixel falls to the
                 // right.
                 m_textRect = new Rectangle(bounds.X + (bounds.Width - totalTextWidth) / 2,
-                        (bounds.Height - totalTextHeight) / 2,
+                        bounds.Y + (bounds.Height - totalTextHeight) / 2,
                         totalTextWidth, totalTextHeight);
             }
+            g.Dispose();
         }
 
         public eHeader(ndMonthEvent calendar)
@@ -169,6 +171,7 @@ namespace PriviZo.Functions.Calendar
             m_calendar = calendar;
             m_backColor = Color.FromArgb(0, 84, 227);
             m_foreColor = Color.White;
+            m_font.Dispose();
             m_font = new Font(m_calendar.Font.FontFamily.Name, 8.25F, FontStyle.Bold);
         }
 
@@ -185,6 +188,7 @@ namespace PriviZo.Functions.Calendar
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();
+            m_font.Dispose();
         }
 
         #endregion

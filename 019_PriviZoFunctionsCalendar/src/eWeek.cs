@@ -44,7 +44,8 @@ namespace PriviZo.Functions.Calendar
 
         public void Dispose()
         {
-            m_region.Dispose();
+            if (m_region != null) m_region.Dispose();
+            m_font.Dispose();
         }
     }
 }

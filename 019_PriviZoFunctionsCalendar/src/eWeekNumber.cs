@@ -43,6 +43,7 @@ namespace PriviZo.Functions.Calendar
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();
+            m_font.Dispose();
         }
     }
 }

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
 using PriviZo.Functions.AddressBook;
@@ -36,12 +37,16 @@ namespace CSharpTests
         }
 
         [Fact]
-        public void MonthPartsDisposeBeforeTheirRegionIsBuilt()
+        public void MonthPartsDisposeBeforeTheirRegionIsBuiltAndLetTheirFontsGo()
         {
             using (ndMonthEvent calendar = new ndMonthEvent())
             {
-                new eWeekNumber(calendar).Dispose();
-                new eHeader(calendar).Dispose();
+                foreach (IDisposable part in new IDisposable[] { new eWeekNumber(calendar), new eHeader(calendar), new eWeek(calendar) })
+                {
+                    Font font = Forms.Field<Font>(part, "m_font");
+                    part.Dispose();
+                    Assert.Throws<ArgumentException>(() => font.GetHeight());
+                }
             }
         }
 

@@ -6,6 +6,7 @@ namespace PriviZo.Functions.Calendar
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();
+            m_font.Dispose();
             foreach (Day day in m_days)
                 if (day != null) day.Dispose();
         }

@@ -66,6 +66,7 @@ namespace PriviZo.Functions.Calendar
         public void Dispose() 
         {  
             if (m_region != null) m_region.Dispose();  
+            m_font.Dispose();
         } 
     }
 }
