@@ -115,7 +115,7 @@ Partial Public Class ndProgressBar
     End Property
     <Category("ProgressBar")> _
     <Description("状态信息文本对齐方式")> _
-    <DefaultValue(GetType(ContentAlignment), "ContentAlignment.MiddleCenter")> _
+    <DefaultValue(GetType(ContentAlignment), "MiddleCenter")> _
     public Property StateTextTextAlign() as ContentAlignment
         Get
             Return Me.mStateTextTextAlign

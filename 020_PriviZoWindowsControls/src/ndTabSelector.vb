@@ -80,8 +80,10 @@ Public Class ndTabSelector
             Return Me.isChecked
         End Get
         Set(ByVal value As Boolean)
-            ' Only stores the flag, and raises no CheckedChanged itself.
+            ' Tells of a change only.
+            If Me.isChecked = value Then Return
             Me.isChecked = value
+            RaiseEvent CheckedChanged(Me, EventArgs.Empty)
         End Set
     End Property
 

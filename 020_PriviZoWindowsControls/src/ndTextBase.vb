@@ -158,7 +158,7 @@ Partial Public Class ndTextBase
 #Region "Property(与TextBox对应)"
     Dim m_ndBorderStyle As ndBorderStyle = ndBorderStyle.FixedSingle
 
-    <DefaultValue(True), Category("Behavior")>
+    <DefaultValue(False), Category("Behavior")>
     Shadows Property AutoSize As Boolean
 
     <DefaultValue(2), Category("Appearance")>

@@ -122,7 +122,7 @@ Partial Public Class ndTextn : Inherits ndTextBase
     ''' <value>Int32</value>
     ''' <returns>Int32</returns>
     ''' <remarks>需重新设置各栏位TextBind属性值</remarks>
-    <Category("PriviZo 属性"), DefaultValue(2), Description("小数位数。")>
+    <Category("PriviZo 属性"), DefaultValue(0), Description("小数位数。")>
     Property ndDecimalCount As Integer
         Get
             Return m_DecCount

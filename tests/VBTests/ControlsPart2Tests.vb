@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.IO
 Imports PriviZo.Windows.Controls
 
@@ -22,6 +23,30 @@ Public Class ControlsPart2Tests
 
     Private Shared Sub Click(ByVal control As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TabSelectorIsCheckedByAClickAndTellsOfEachChange()
+        Dim selector As New ndTabSelector()
+        AddHandler selector.CheckedChanged, Sub() m_Events.Add("CheckedChanged " & selector.Checked)
+        Host(selector)
+        Click(selector)
+        Click(selector)
+        selector.Checked = False
+        Assert.Equal({"CheckedChanged True", "CheckedChanged False"}, m_Events)
+    End Sub
+
+    <Fact>
+    Public Sub TheDesignerKeepsWhatDiffersFromTheStartingValuesAndTheSettingsAreMade()
+        For Each control As Control In New Control() {New ndTextn(), New ndTextBase(), New ndProgressBar()}
+            For Each name As String In {"ndDecimalCount", "AutoSize", "StateTextTextAlign"}
+                Dim [property] As PropertyDescriptor = TypeDescriptor.GetProperties(control)(name)
+                If [property] IsNot Nothing AndAlso [property].Attributes.OfType(Of DefaultValueAttribute)().Any() Then
+                    Assert.False([property].ShouldSerializeValue(control), control.GetType().Name & "." & name)
+                End If
+            Next
+        Next
+        Assert.NotNull(GetType(ndButton).Assembly.GetType("PriviZo.Windows.Controls.My.MySettings").GetProperty("Default").GetValue(Nothing))
     End Sub
 
     <Fact>

@@ -9,7 +9,7 @@ Namespace My
     Partial Friend NotInheritable Class MySettings
         Inherits Global.System.Configuration.ApplicationSettingsBase
 
-        Private Shared defaultInstance As MySettings
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings), MySettings)
 
 #Region "My.Settings 自动保存功能"
 #If _MyType = "WindowsForms" Then
