@@ -24,6 +24,8 @@ Partial Public Class DownLoadManage
 
             Me.ReloadDB()
         Catch ex As Exception
+            ' Without its database the manager is of no use: its maker is told.
+            Throw
         End Try
     End Sub
 

@@ -95,6 +95,7 @@ Public Class Http
                 req.Timeout = 20000
                 Dim resp As HttpWebResponse = CType(req.GetResponse, HttpWebResponse)
                 Dim remoteFileSize As Long = resp.Headers.Get("Content-Length")
+                resp.Close()
                 If remoteFileSize > 0 Then
                     PriviZo.SDK.Utility.Logger.Log(DateTime.Now.ToLongTimeString & "-___远程文件大小:" & remoteFileSize, True)
                     m_NetConnected = True

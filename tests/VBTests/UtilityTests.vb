@@ -28,25 +28,48 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
-    Public Sub IsConnectedAsksTheUpdateAddress()
+    Public Sub IsConnectedAsksTheUpdateAddressAndLetsEachAnswerGo()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        ' A server that keeps each connection open and answers every request on it.
+        Dim clients As New List(Of TcpClient)
         Dim server As New Threading.Thread(
             Sub()
-                Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
-                    Dim request(4095) As Byte
-                    stream.Read(request, 0, request.Length)
-                    Dim answer() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: 5" & vbCrLf & vbCrLf & "hello")
-                    stream.Write(answer, 0, answer.Length)
-                End Using
-            End Sub)
+                Try
+                    Do
+                        Dim client As TcpClient = listener.AcceptTcpClient()
+                        SyncLock clients
+                            clients.Add(client)
+                        End SyncLock
+                        Dim answering As New Threading.Thread(
+                            Sub()
+                                Try
+                                    Dim stream As NetworkStream = client.GetStream()
+                                    Dim request(4095) As Byte
+                                    While stream.Read(request, 0, request.Length) > 0
+                                        Dim answer() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 5" & vbCrLf & vbCrLf & "hello")
+                                        stream.Write(answer, 0, answer.Length)
+                                    End While
+                                Catch ex As Exception
+                                End Try
+                            End Sub) With {.IsBackground = True}
+                        answering.Start()
+                    Loop
+                Catch ex As SocketException
+                End Try
+            End Sub) With {.IsBackground = True}
         server.Start()
         Environment.SetEnvironmentVariable("UPDATE_URL", "http://127.0.0.1:" & port & "/update.xml")
         Try
-            Assert.True(Http.IsConnected)
-            server.Join()
+            ' More asks than a host's connections, each of which an unclosed answer would hold.
+            For i As Integer = 1 To 3
+                Assert.True(Http.IsConnected)
+            Next
             listener.Stop()
+            SyncLock clients
+                clients.ForEach(Sub(client) client.Close())
+            End SyncLock
             Assert.False(Http.IsConnected)
         Finally
             Environment.SetEnvironmentVariable("UPDATE_URL", Nothing)
