@@ -35,10 +35,12 @@ namespace Feedback
             try
             {
                 IFormatter formatter = new BinaryFormatter();
-                Stream stream = new FileStream(file, FileMode.Create,
-                  FileAccess.Write, FileShare.None);
-                formatter.Serialize(stream, tObj);
-                stream.Close();
+                using (Stream stream = new FileStream(file, FileMode.Create,
+                  FileAccess.Write, FileShare.None))
+                {
+                    formatter.Serialize(stream, tObj);
+                    stream.Close();
+                }
                 return true;
             }
             catch

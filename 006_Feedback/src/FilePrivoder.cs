@@ -9,12 +9,15 @@ namespace Feedback
         public static string GetiTunesFileName()
         {
             RegistryKey iTunes = Registry.LocalMachine.OpenSubKey("Software\\Apple Inc.\\Apple Mobile Device Support");
-            if (iTunes == null || iTunes.GetValue("InstallDir") == null)
+            using (iTunes)
             {
-                return string.Empty;
+                if (iTunes == null || iTunes.GetValue("InstallDir") == null)
+                {
+                    return string.Empty;
+                }
+                string iTunesFile = iTunes.GetValue("InstallDir").ToString();
+                return Path.Combine(iTunesFile, "bin\\iTunesMobileDevice.dll");
             }
-            string iTunesFile = iTunes.GetValue("InstallDir").ToString();
-            return Path.Combine(iTunesFile, "bin\\iTunesMobileDevice.dll");
          }
 
         public static string GetiTunesVersion()
@@ -46,7 +49,11 @@ namespace Feedback
             }
             if (regSubNode != null)
             {
-                return regSubNode.GetSubKeyNames()[0];
+                using (regSubNode)
+                {
+                    string[] versions = regSubNode.GetSubKeyNames();
+                    if (versions.Length > 0) return versions[0];
+                }
             }
 
             return string.Empty;

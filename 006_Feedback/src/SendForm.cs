@@ -449,7 +449,7 @@ namespace Feedback
 			this.ActiveControl = this.txtWrite;
 			this.diagnoseInfo = new DiagnoseInfo();
 			this.diagnoseInfo.PhoneKind = FuncUtils.PhoneKind;
-			this.diagnoseInfo.Date = DateTime.Now.ToString("yyyy-MM-dd hh:mm:ss");
+			this.diagnoseInfo.Date = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss");
 			RegistryKey localMachine = Registry.LocalMachine;
 			RegistryKey registryKey = localMachine.OpenSubKey("Software\\Microsoft\\Windows NT\\CurrentVersion");
 			// If the key is missing, OpenSubKey returns null and GetValue throws. The empty catch
@@ -523,16 +523,16 @@ namespace Feedback
 			this.txt_diagnose.Text += this.diagnoseInfo.ToString();
 			this.txt_diagnose.Text += string2;
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status5"), 100, 100);
-			// DateAndTime.Timer counts seconds since midnight. The loop keeps the finished loading
-			// window visible for about 0.2 s while still pumping messages, so the form stays
-			// responsive before it closes.
+			// DateAndTime.Timer counts seconds since midnight (a day is added where it passes
+			// midnight). The loop keeps the finished loading window visible for about 0.2 s while
+			// still pumping messages, so the form stays responsive before it closes.
 			double num = DateAndTime.Timer;
 			do
 			{
 				Application.DoEvents();
 				Thread.Sleep(50);
 			}
-			while (DateAndTime.Timer - num <= 0.2);
+			while ((DateAndTime.Timer - num + 86400.0) % 86400.0 <= 0.2);
 			loadingForm.Close();
 		}
 
@@ -1013,7 +1013,7 @@ namespace Feedback
 				this.formUsrList.Add(new KeyValuePair<string, string>("fbsender097@mail.example", "PASSWORD_PLACEHOLDER"));
 				this.formUsrList.Add(new KeyValuePair<string, string>("fbsender098@mail.example", "PASSWORD_PLACEHOLDER"));
 				this.formUsrList.Add(new KeyValuePair<string, string>("fbsender099@mail.example", "PASSWORD_PLACEHOLDER"));
-				this.formUsrList.Add(new KeyValuePair<string, string>("fbsender100@mail.example ", "PASSWORD_PLACEHOLDER"));
+				this.formUsrList.Add(new KeyValuePair<string, string>("fbsender100@mail.example", "PASSWORD_PLACEHOLDER"));
 			}
 			// A random sender account is chosen on every call, so each retry in DoRestSend may log
 			// in with a different account.
@@ -1079,11 +1079,13 @@ namespace Feedback
 					NetworkCredential networkCredential = this.GetNetworkCredential();
 					string userName = networkCredential.UserName;
 					string mailAddressTo = this.GetMailAddressTo();
-					MailMessage mailMessage = this.BuildMailMessage(userName, mailAddressTo);
-					// The timeout is in milliseconds, so 10000 is 10 seconds per attempt.
-					smtpClient.Timeout = 10000;
-					smtpClient.Credentials = networkCredential;
-					smtpClient.Send(mailMessage);
+					using (MailMessage mailMessage = this.BuildMailMessage(userName, mailAddressTo))
+					{
+						// The timeout is in milliseconds, so 10000 is 10 seconds per attempt.
+						smtpClient.Timeout = 10000;
+						smtpClient.Credentials = networkCredential;
+						smtpClient.Send(mailMessage);
+					}
 					waitForm.Text = Language.GetString("Form.Title.Sendsuccess");
 					waitForm.StatusText = Language.GetString("Label.Status.Success");
 					// After a successful first attempt, Send is disabled so the same report is not
@@ -1111,6 +1113,7 @@ namespace Feedback
 				}
 				finally
 				{
+					smtpClient.Dispose();
 					waitForm.CloseButton = true;
 					base.Enabled = true;
 				}
@@ -1133,9 +1136,11 @@ namespace Feedback
 					NetworkCredential networkCredential = this.GetNetworkCredential();
 					string userName = networkCredential.UserName;
 					string mailAddressTo = this.GetMailAddressTo();
-					MailMessage mailMessage = this.BuildMailMessage(userName, mailAddressTo);
-					client.Credentials = networkCredential;
-					client.Send(mailMessage);
+					using (MailMessage mailMessage = this.BuildMailMessage(userName, mailAddressTo))
+					{
+						client.Credentials = networkCredential;
+						client.Send(mailMessage);
+					}
 					result = true;
 				}
 				catch (Exception)
@@ -1173,7 +1178,7 @@ namespace Feedback
 			SaveFileDialog saveFileDialog = new SaveFileDialog();
 			saveFileDialog.Filter = Language.GetString("FileDialog.Filter");
 			// The dialog result is not checked. On cancel, FileName is empty, the StreamWriter
-			// constructor throws, and the empty catch leaves nothing written.
+			// constructor throws, and the catch leaves nothing written; any other failure is told.
 			saveFileDialog.ShowDialog();
 			string fileName = saveFileDialog.FileName;
 			try
@@ -1192,8 +1197,9 @@ namespace Feedback
 					streamWriter.Write(this.txt_diagnose.Text);
 				}
 			}
-			catch
+			catch (Exception ex)
 			{
+				if (fileName.Length > 0) MessageBox.Show(this, ex.Message, this.Text);
 			}
 		}
 
