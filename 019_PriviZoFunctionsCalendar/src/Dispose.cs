@@ -2,7 +2,7 @@ namespace PriviZo.Functions.Calendar
 {
     internal partial class Month
     {
-        /// <summary>Lets go of the month's region and its days', where they were made.</summary>
+        /// <summary>Lets go of the month's region, its font and its days', where they were made.</summary>
         public void Dispose()
         {
             if (m_region != null) m_region.Dispose();

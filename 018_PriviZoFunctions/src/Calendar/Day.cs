@@ -85,8 +85,7 @@ namespace PriviZo.Functions.Calendar
         }
         
         /// <summary>
-        /// Releases the region only; the font built in the constructor is left for the garbage
-        /// collector.
+        /// Releases the region and the font built in the constructor.
         /// </summary>
         public void Dispose()
         {

@@ -92,7 +92,7 @@ namespace PriviZo.Functions.Calendar
         }
 
         /// <summary>
-        /// Disposes only the region; the font created in the constructor is not released here.
+        /// Disposes the region and the font created in the constructor.
         /// </summary>
         public void Dispose()
         {

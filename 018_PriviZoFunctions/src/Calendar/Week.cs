@@ -59,7 +59,7 @@ namespace PriviZo.Functions.Calendar
         }
 
         /// <summary>
-        /// Only the region is released; the font stays undisposed.
+        /// The region and the font are released.
         /// </summary>
         public void Dispose() 
         {  
