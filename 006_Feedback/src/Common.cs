@@ -39,7 +39,6 @@ namespace Feedback
                   FileAccess.Write, FileShare.None))
                 {
                     formatter.Serialize(stream, tObj);
-                    stream.Close();
                 }
                 return true;
             }
