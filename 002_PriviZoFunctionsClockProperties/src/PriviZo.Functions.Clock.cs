@@ -9,7 +9,7 @@ namespace PriviZo.Functions.Clock.Properties {
     internal class Resources {
         
         /// <summary>
-        /// Never assigned in the code shown; the ResourceManager property below is an auto-property
+        /// Never assigned; the ResourceManager property below is an auto-property
         /// and does not read this field.
         /// </summary>
         private static global::System.Resources.ResourceManager resourceMan;
