@@ -108,7 +108,7 @@ namespace PriviZo.Functions.RssNews
         /// <summary>
         /// Counts calls to CheckStartUpReconnect and runs from 0 to 15 before wrapping back to 0.
         /// </summary>
-        private static int trickMiniute = 0;
+        private static int tickMinute = 0;
         /// <summary>
         /// Starts one hour in the past so the first check already passes the five-minute gap.
         /// </summary>
@@ -143,7 +143,7 @@ namespace PriviZo.Functions.RssNews
             int netType = ndFunctions.F.GetNetworkType();
             if (netType == 2)
             {
-                if (trickMiniute == 0)
+                if (tickMinute == 0)
                 {
                     System.TimeSpan tp = new TimeSpan(DateTime.Now.Ticks - lastUpdateTime.Ticks);
                     if (tp.TotalMinutes >= 5)
@@ -165,11 +165,11 @@ namespace PriviZo.Functions.RssNews
                     }
                 }
 
-                trickMiniute += 1;
+                tickMinute += 1;
 
-                if (trickMiniute > 15)
+                if (tickMinute > 15)
                 {
-                    trickMiniute = 0;
+                    tickMinute = 0;
                 }
             }
         }

@@ -280,7 +280,7 @@ namespace PriviZo.Functions.RssNews.RssUtility
 
         #region 赋值回掉函数(删除文件同步)
         /// <summary>
-        /// These setters only store the callbacks; the delete and upload code shown here raises the
+        /// These setters only store the callbacks; the delete and upload code here raises the
         /// events instead.
         /// </summary>
         public void DeleteFilesProgress(DeleteProgressHandler e)
