@@ -36,11 +36,9 @@ namespace Feedback
 
         }
 
-        public static string GeNdIpInstallVersion()
+        public static string GetNdIpInstallVersion()
         {
-            RegistryKey regSubNode = null;
-
-            regSubNode = Registry.LocalMachine.OpenSubKey("Software\\PriviZo Zennenex Inc.\\91 PC Suite");
+            RegistryKey regSubNode = Registry.LocalMachine.OpenSubKey("Software\\PriviZo Zennenex Inc.\\91 PC Suite");
 
             if (regSubNode == null)
             {
@@ -76,7 +74,7 @@ namespace Feedback
         public static string GetNdWMUpdateVersion()
         {
             string BaseFolder = Directory.GetCurrentDirectory();
-            BaseFolder = BaseFolder.Trim(new char[] { '\\' }) + "\\panda pc suite.exe";
+            BaseFolder = BaseFolder.Trim(new char[] { '\\' }) + "\\" + FeadbackConst.wmPCSuite;
             if (File.Exists(BaseFolder))
             {
                 return FileVersionInfo.GetVersionInfo(BaseFolder).FileVersion;

@@ -456,21 +456,21 @@ namespace Feedback
 			// then leaves PcOS unset, and the report is still built.
 			try
 			{
-				object value = registryKey.GetValue("ProductName");
-				object value2 = registryKey.GetValue("CSDVersion");
-				string text = "";
-				string text2 = "";
-				if (value != null)
+				object productName = registryKey.GetValue("ProductName");
+				object servicePack = registryKey.GetValue("CSDVersion");
+				string productText = "";
+				string servicePackText = "";
+				if (productName != null)
 				{
-					text = value.ToString();
+					productText = productName.ToString();
 				}
-				if (value2 != null)
+				if (servicePack != null)
 				{
-					text2 = value2.ToString();
+					servicePackText = servicePack.ToString();
 				}
 				// Two spaces separate the product name from the service pack. An empty CSDVersion
 				// leaves only the trailing spaces.
-				this.diagnoseInfo.PcOS = text + "  " + text2;
+				this.diagnoseInfo.PcOS = productText + "  " + servicePackText;
 			}
 			catch
 			{
@@ -479,21 +479,21 @@ namespace Feedback
 			registryKey = localMachine.OpenSubKey("Software\\Microsoft\\Internet Explorer");
 			try
 			{
-				object value3 = registryKey.GetValue("Version").ToString();
-				object value4 = registryKey.GetValue("Build");
-				string text3 = "";
-				string text4 = "";
-				if (value3 != null)
+				object version = registryKey.GetValue("Version").ToString();
+				object build = registryKey.GetValue("Build");
+				string versionText = "";
+				string buildText = "";
+				if (version != null)
 				{
-					text3 = value3.ToString();
+					versionText = version.ToString();
 				}
-				if (value4 != null)
+				if (build != null)
 				{
-					text4 = value4.ToString();
+					buildText = build.ToString();
 				}
 				// If the Internet Explorer key or a value is missing, the catch leaves IeEdition
 				// unset.
-				this.diagnoseInfo.IeEdition = text3 + " Build:" + text4;
+				this.diagnoseInfo.IeEdition = versionText + " Build:" + buildText;
 			}
 			catch
 			{
@@ -507,7 +507,7 @@ namespace Feedback
 			// "2048.00MB".
 			this.diagnoseInfo.PcAvailPhys = (mEMORY_INFO.dwAvailPhys / 1024.0 / 1024.0).ToString("0.00") + "MB";
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status2"), 40, 100);
-			this.diagnoseInfo.NdInstallVersion = this.GeNdInstallVersion();
+			this.diagnoseInfo.NdInstallVersion = this.GetNdInstallVersion();
 			this.diagnoseInfo.NdUpdateVersion = this.GetNdUpdateVersion();
 			this.BuildExcepInstance(this.diagnoseInfo);
 			this.BuildPhoneInfo(this.diagnoseInfo);
@@ -587,62 +587,60 @@ namespace Feedback
 		/// </summary>
 		private void BuildFileHashCode(DiagnoseInfo diagnoseInfo)
 		{
-			string text = string.Empty;
+			string root = string.Empty;
 			switch (FuncUtils.PhoneKind)
 			{
 			case PhoneKind.iPhone:
-				text = Folder.AppFolder;
+				root = Folder.AppFolder;
 				break;
 			case PhoneKind.Wm:
-				text = Folder.AppFolder;
+				root = Folder.AppFolder;
 				break;
 			default:
-				text = Folder.AppFolder;
+				root = Folder.AppFolder;
 				break;
 			}
-			if (!string.IsNullOrEmpty(text))
+			if (!string.IsNullOrEmpty(root))
 			{
 				Dictionary<string, string> dictionary = new Dictionary<string, string>();
 				Stack stack = new Stack();
-				stack.Push(text);
-				dictionary.Add(".", text);
+				stack.Push(root);
+				dictionary.Add(".", root);
 				// The cap is checked both here and after each file. Because the break fires once
 				// Count exceeds 500, the dictionary holds at most 501 entries, the root entry
 				// included.
 				while (stack.Count > 0 && dictionary.Count <= 500)
 				{
-					string text2 = stack.Pop().ToString();
-					FileStream fileStream = null;
-					string[] files = Directory.GetFiles(text2);
-					foreach (string text3 in files)
+					string folder = stack.Pop().ToString();
+					string[] files = Directory.GetFiles(folder);
+					foreach (string file in files)
 					{
 						try
 						{
-							fileStream = new FileStream(text3, FileMode.Open, FileAccess.Read);
-							using (FileStream inputStream = fileStream)
+							using (FileStream fileStream = new FileStream(file, FileMode.Open, FileAccess.Read))
 							{
-								MD5CryptoServiceProvider mD5CryptoServiceProvider = new MD5CryptoServiceProvider();
-								byte[] inArray = mD5CryptoServiceProvider.ComputeHash(fileStream);
-								dictionary.Add(text3, Convert.ToBase64String(inArray));
+								MD5CryptoServiceProvider md5 = new MD5CryptoServiceProvider();
+								byte[] hash = md5.ComputeHash(fileStream);
+								dictionary.Add(file, Convert.ToBase64String(hash));
 							}
 						}
 						catch
 						{
-							dictionary.Add(text3, "-1");
+							dictionary.Add(file, "-1");
 						}
 						if (dictionary.Count > 500)
 						{
 							break;
 						}
 					}
-					string[] directories = Directory.GetDirectories(text2);
-					foreach (string text4 in directories)
+					string[] directories = Directory.GetDirectories(folder);
+					foreach (string directory in directories)
 					{
 						// This is an exact, case-sensitive string comparison. Only a path equal to
 						// AppFolder + "html" is skipped, and that subtree is never walked.
-						if (!text4.Equals(Folder.AppFolder + "html"))
+						if (!directory.Equals(Folder.AppFolder + "html"))
 						{
-							stack.Push(text4);
+							stack.Push(directory);
 						}
 					}
 				}
@@ -675,16 +673,16 @@ namespace Feedback
 			return result;
 		}
 
-		private string GeNdInstallVersion()
+		private string GetNdInstallVersion()
 		{
 			string result = string.Empty;
 			switch (FuncUtils.PhoneKind)
 			{
 			case PhoneKind.iPhone:
-				result = FilePrivoder.GeNdIpInstallVersion();
+				result = FilePrivoder.GetNdIpInstallVersion();
 				break;
 			case PhoneKind.Wm:
-				result = FilePrivoder.GeNdIpInstallVersion();
+				result = FilePrivoder.GetNdIpInstallVersion();
 				break;
 			case PhoneKind.Default:
 				break;
@@ -699,21 +697,21 @@ namespace Feedback
 		/// </summary>
 		private void BuildPhoneInfo(DiagnoseInfo diagnoseInfo)
 		{
-			string text = string.Empty;
+			string dataFile = string.Empty;
 			switch (FuncUtils.PhoneKind)
 			{
 			case PhoneKind.iPhone:
-				text = Path.Combine(Folder.TempFolder, "diagnostic.dat");
+				dataFile = Path.Combine(Folder.TempFolder, FeadbackConst.DiagnosticName);
 				break;
 			case PhoneKind.Wm:
-				text = Path.Combine(Path.GetTempPath(), "diagnostic.dat");
+				dataFile = Path.Combine(Path.GetTempPath(), FeadbackConst.DiagnosticName);
 				break;
 			}
-			if (!string.IsNullOrEmpty(text) && File.Exists(text))
+			if (!string.IsNullOrEmpty(dataFile) && File.Exists(dataFile))
 			{
 				try
 				{
-					DataTable data = Common.Deserialize<DataTable>(text);
+					DataTable data = Common.Deserialize<DataTable>(dataFile);
 					this.BuildPhoneInfoByData(data, diagnoseInfo);
 				}
 				catch (Exception ex)
@@ -799,10 +797,10 @@ namespace Feedback
 			switch (FuncUtils.PhoneKind)
 			{
 			case PhoneKind.iPhone:
-				result = Path.Combine(Folder.TempFolder, "Exception.dat");
+				result = Path.Combine(Folder.TempFolder, FeadbackConst.ExceptionFileName);
 				break;
 			case PhoneKind.Wm:
-				result = Path.Combine(Path.GetTempPath(), "Exception.dat");
+				result = Path.Combine(Path.GetTempPath(), FeadbackConst.ExceptionFileName);
 				break;
 			}
 			return result;
@@ -830,29 +828,29 @@ namespace Feedback
 				userWriteInfo.LinkKind = UserLinkKind.Email;
 			}
 			// The chosen time slots are joined with "或". For example, cb1 checked plus a custom
-			// text of "周末" gives "9：00~12：00或周末".
-			string text = string.Empty;
+			// linkDate of "周末" gives "9：00~12：00或周末".
+			string linkDate = string.Empty;
 			if (this.cb1.Checked)
 			{
-				text += this.cb1.Text;
+				linkDate += this.cb1.Text;
 			}
 			if (this.cb2.Checked)
 			{
-				if (!string.IsNullOrEmpty(text))
+				if (!string.IsNullOrEmpty(linkDate))
 				{
-					text += "或";
+					linkDate += "或";
 				}
-				text += this.cb2.Text;
+				linkDate += this.cb2.Text;
 			}
 			if (this.cbCustomDate.Checked)
 			{
-				if (!string.IsNullOrEmpty(text))
+				if (!string.IsNullOrEmpty(linkDate))
 				{
-					text += "或";
+					linkDate += "或";
 				}
-				text += this.txtCustomDate.Text;
+				linkDate += this.txtCustomDate.Text;
 			}
-			userWriteInfo.LinkDate = text;
+			userWriteInfo.LinkDate = linkDate;
 			return userWriteInfo;
 		}
 
@@ -863,17 +861,16 @@ namespace Feedback
 		/// </summary>
 		private string DiagnoseToBeSerialized()
 		{
-			DateTime dateTime = new DateTime(DateTime.Now.Ticks);
-			string text = dateTime.ToString("yyyyMMdd");
-			string text2 = Path.GetTempPath().Trim(new char[]
+			string day = DateTime.Now.ToString("yyyyMMdd");
+			string path = Path.GetTempPath().Trim(new char[]
 			{
 				'\\'
-			}) + "\\" + string.Format("Diagnose_{0}_{1}_{2}.ndr", FuncUtils.PhoneKind, text, Guid.NewGuid().ToString("N"));
+			}) + "\\" + string.Format("Diagnose_{0}_{1}_{2}.ndr", FuncUtils.PhoneKind, day, Guid.NewGuid().ToString("N"));
 			string result;
 			try
 			{
-				Common.Serialize<DiagnoseInfo>(text2, this.diagnoseInfo);
-				result = text2;
+				Common.Serialize<DiagnoseInfo>(path, this.diagnoseInfo);
+				result = path;
 			}
 			catch
 			{
@@ -1026,35 +1023,34 @@ namespace Feedback
 
 		private void btnSend_Click(object sender, EventArgs e)
 		{
-			string text = string.Empty;
-			// num works as a set of bit flags: 1 means the description is missing, 2 means every
+			string prompt = string.Empty;
+			// missing works as a set of bit flags: 1 means the description is missing, 2 means every
 			// contact field is missing, and 3 means both.
-			int num = 0;
-			text = Language.GetString("Message.LostInfoHead");
+			int missing = 0;
+			prompt = Language.GetString("Message.LostInfoHead");
 			if (this.txtWrite.Text.Length == 0)
 			{
-				num++;
-				text = text + "  " + Language.GetString("Message.LostInfoDescription");
+				missing++;
+				prompt = prompt + "  " + Language.GetString("Message.LostInfoDescription");
 			}
 			if (this.txtEmail.Text.Length == 0 && this.txtPhNo.Text.Length == 0 && this.txtQQ.Text.Length == 0)
 			{
-				num += 2;
-				text = text + "  " + Language.GetString("Message.LostInfoLink");
+				missing += 2;
+				prompt = prompt + "  " + Language.GetString("Message.LostInfoLink");
 			}
-			text += Language.GetString("Message.LostInfoTail");
-			// When num is 0 there is no prompt. Answering Yes also sends, even with missing
+			prompt += Language.GetString("Message.LostInfoTail");
+			// When missing is 0 there is no prompt. Answering Yes also sends, even with missing
 			// fields.
-			if (num != 0 && MessageBox.Show(text, Language.GetString("Message.Info"), MessageBoxButtons.YesNo, MessageBoxIcon.Asterisk) == DialogResult.No)
+			if (missing != 0 && MessageBox.Show(prompt, Language.GetString("Message.Info"), MessageBoxButtons.YesNo, MessageBoxIcon.Asterisk) == DialogResult.No)
 			{
-				int num2 = num;
 				// When the description is missing (1 or 3), the description tab is focused first.
 				// Otherwise the contact tab is focused.
-				if (num2 == 1 || num2 == 3)
+				if (missing == 1 || missing == 3)
 				{
 					this.tcqeBack.SelectedIndex = 0;
 					this.txtWrite.Focus();
 				}
-				else if (num2 == 2)
+				else if (missing == 2)
 				{
 					this.tcqeBack.SelectedIndex = 1;
 					this.txtEmail.Focus();
@@ -1098,8 +1094,7 @@ namespace Feedback
 					// recurses while it stays above 0. That allows at most 20 retries, 21 attempts
 					// in all. The failure text shows the first exception's message, not the last.
 					int restSendCount = 20;
-					bool flag = this.DoRestSend(smtpClient, ref restSendCount);
-					if (!flag)
+					if (!this.DoRestSend(smtpClient, ref restSendCount))
 					{
 						waitForm.Text = Language.GetString("Form.Title.SendFailed");
 						waitForm.StatusText = Language.GetString("Label.Status.Failed") + ex.Message;
@@ -1160,8 +1155,7 @@ namespace Feedback
 			MailAddress to = new MailAddress(strTo);
 			MailMessage mailMessage = new MailMessage(from, to);
 			mailMessage.Subject = "ZX诊断报告";
-			string body = "这是ZX用户提供的诊断报告。";
-			mailMessage.Body = body;
+			mailMessage.Body = "这是ZX用户提供的诊断报告。";
 			// Encoding.Default is the system ANSI code page, so the Chinese subject and body are
 			// sent in the local code page.
 			mailMessage.IsBodyHtml = true;
