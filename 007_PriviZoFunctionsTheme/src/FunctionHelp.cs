@@ -1,7 +1,7 @@
 namespace PriviZo.Functions.Theme
 {
     /// <summary>
-    /// Declares no members and is never instantiated by the code shown, so it holds no state.
+    /// Declares no members and is never instantiated, so it holds no state.
     /// </summary>
     public class FunctionHelp
     {

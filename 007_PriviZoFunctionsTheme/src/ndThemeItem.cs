@@ -21,7 +21,7 @@ namespace PriviZo.Functions.Theme
         protected System.Drawing.Image imgBackImage;
 
         private bool isOnFocus;
-        private System.Drawing.Color mouserEnterColor;
+        private System.Drawing.Color mouseEnterColor;
         private System.Drawing.Color selectColor;
         /// <summary>
         /// Holds one of the IndexCode values as an int, because changeState takes its argument as
@@ -87,17 +87,17 @@ namespace PriviZo.Functions.Theme
         }
 
         /// <summary>
-        /// Mouser Enter Color
+        /// Mouse Enter Color
         /// </summary>
         public System.Drawing.Color MouseEnterColor
         {
             get
             {
-                return this.mouserEnterColor;
+                return this.mouseEnterColor;
             }
             set
             {
-                this.mouserEnterColor = value;
+                this.mouseEnterColor = value;
             }
         }
 
@@ -196,7 +196,7 @@ namespace PriviZo.Functions.Theme
         #region Method
 
 
-        public void BegionEdit()
+        public void BeginEdit()
         {
             // Switches the control into its text input state so the user can type a new name.
             changeState((int)(IndexCode.Input));

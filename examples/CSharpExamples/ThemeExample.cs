@@ -27,7 +27,7 @@ namespace CSharpExamples
                 item.LabelEdited += (s, e) => Console.WriteLine("LabelEdited: " + item.ThemeKey + " is now " + e.Label);
             }
             form.Controls.AddRange(new Control[] { first, second });
-            first.PictureClick += (s, e) => first.BegionEdit();
+            first.PictureClick += (s, e) => first.BeginEdit();
             Application.Run(form);
             return 0;
         }

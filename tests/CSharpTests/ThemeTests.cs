@@ -18,13 +18,13 @@ namespace CSharpTests
             tile.LabelEdited += (s, e) => events.Add("LabelEdited " + e.Label);
             Forms.Invoke(tile.Controls["picImage"], "OnClick", EventArgs.Empty);
             tile.Checked = true;
-            tile.BegionEdit();
+            tile.BeginEdit();
             TextBox name = (TextBox)tile.Controls["panel1"].Controls["txtLable"];
             Assert.True(name.Visible);
             name.Text = "Ocean";
             Forms.Invoke(name, "OnKeyDown", new KeyEventArgs(Keys.Enter));
             Assert.False(name.Visible);
-            tile.BegionEdit();
+            tile.BeginEdit();
             name.Text = "Forest";
             Forms.Invoke(name, "OnKeyDown", new KeyEventArgs(Keys.Escape));
             Assert.Equal(new[] { "PictureClick", "CheckedChanged True", "LabelEdited Ocean" }, events);
