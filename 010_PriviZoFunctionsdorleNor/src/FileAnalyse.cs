@@ -7,8 +7,7 @@ using System.Timers;
 namespace PriviZo.Functions.dorleNor
 {
     /// <summary>
-    /// Empty type; its using directives bring in timers and the utility namespace without using
-    /// them.
+    /// Empty type; its using directive brings in timers without using them.
     /// </summary>
     internal class FileAnalyse
     {
