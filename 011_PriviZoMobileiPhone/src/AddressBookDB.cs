@@ -91,9 +91,9 @@ namespace PriviZo.Mobile.iPhone
             return ExecuteAndGetIdList(sql, this.addressBookConn); 
         }
 
-        public bool ChackHasData(string sql)
+        public bool CheckHasData(string sql)
         {
-            return ChackHasData(sql, this.addressBookConn); 
+            return CheckHasData(sql, this.addressBookConn); 
         }
 
         public DataTable ExecuteQuery(string sql)

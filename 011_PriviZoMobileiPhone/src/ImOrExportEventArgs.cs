@@ -1,4 +1,4 @@
-#region Using Statements in Form1
+#region Using Statements
 
 using System;
 

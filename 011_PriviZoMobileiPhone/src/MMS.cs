@@ -22,12 +22,12 @@ namespace PriviZo.Mobile.iPhone
         /// <summary>
         /// -1 means the message id has not been set.
         /// </summary>
-        private Int64 mMesssageID = -1;
+        private Int64 mMessageID = -1;
 
-        public Int64 MesssageID
+        public Int64 MessageID
         {
-            get { return mMesssageID; }
-            set { mMesssageID = value; }
+            get { return mMessageID; }
+            set { mMessageID = value; }
         }
 
         /// <summary>

@@ -42,7 +42,7 @@ namespace PriviZo.Mobile.iPhone
         object m_value;
 
         /// <summary>
-        /// identifer
+        /// identifier
         /// </summary>
         int identifier;
 

@@ -117,8 +117,8 @@ namespace CSharpTests
                 Assert.Equal(2, book.ExecuteAndGetId("SELECT COUNT(*) FROM ABPerson"));
                 Assert.Equal(-1, book.ExecuteAndGetId("SELECT First FROM ABPerson WHERE ROWID = 1"));
                 Assert.Equal(new List<int> { 1, 2 }, book.ExecuteAndGetIdList("SELECT ROWID FROM ABPerson ORDER BY ROWID"));
-                Assert.True(book.ChackHasData("SELECT 1 FROM ABPerson WHERE First = 'Ada'"));
-                Assert.False(book.ChackHasData("SELECT 1 FROM ABPerson WHERE First = 'Grace'"));
+                Assert.True(book.CheckHasData("SELECT 1 FROM ABPerson WHERE First = 'Ada'"));
+                Assert.False(book.CheckHasData("SELECT 1 FROM ABPerson WHERE First = 'Grace'"));
                 Assert.Equal("Babbage", book.ExecuteQuery("SELECT Last FROM ABPerson WHERE ROWID = 2").Rows[0][0]);
                 using (var reader = book.ExecuteReader("SELECT First FROM ABPerson ORDER BY ROWID"))
                 {

@@ -101,7 +101,7 @@ namespace CSharpTests
             iPicturesSqlist pictures = new iPicturesSqlist();
             Watch(pictures);
             Assert.Equal("first", pictures.LoadPictures().Single().title);
-            Assert.False(pictures.isNeedRestar);
+            Assert.False(pictures.isNeedRestart);
 
             iPictures added = pictures.AddPictures(Picture("beach.jpg", 30, 30, ImageFormat.Jpeg));
             Assert.Equal(2, added.primaryKey);
@@ -111,7 +111,7 @@ namespace CSharpTests
             Assert.False(pictures.DeletePictures(new iPictures { primaryKey = 99 }));
             pictures.Dispose();
 
-            Assert.True(pictures.isNeedRestar);
+            Assert.True(pictures.isNeedRestart);
             Assert.False(OnPhone("IMG_0001.JPG"));
             using (SQLiteConnection conn = new SQLiteConnection("Data Source=" + database))
             using (SQLiteCommand cmd = new SQLiteCommand("SELECT title || ':' || directory || '/' || filename FROM Photo", conn))

@@ -39,7 +39,7 @@ namespace PriviZo.Mobile.iPhone.Photos
             get;
         }
 
-        public abstract bool isNeedRestar
+        public abstract bool isNeedRestart
         {
             get;
         }

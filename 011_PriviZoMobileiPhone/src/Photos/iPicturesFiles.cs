@@ -25,7 +25,7 @@ namespace PriviZo.Mobile.iPhone.Photos
         /// <summary>
         /// Always false: this source never asks for a restart.
         /// </summary>
-        public override bool isNeedRestar
+        public override bool isNeedRestart
         {
             get { return false; }
         }

@@ -32,7 +32,7 @@ namespace PriviZo.Mobile.iPhone.Photos
         /// A restart is reported through its own flag, unlike the file-backed source which never
         /// asks for one.
         /// </summary>
-        public override bool isNeedRestar
+        public override bool isNeedRestart
         {
             get { return m_isNeedRestar; }
         }

@@ -93,7 +93,7 @@ namespace PriviZo.Mobile.iPhone
             return ids;
         }
 
-        private bool ChackHasData(string sql, SQLiteConnection conn)
+        private bool CheckHasData(string sql, SQLiteConnection conn)
         {
             using (IDataReader reader = ExecuteReader(sql, conn)) return reader.Read();
         }

@@ -12,7 +12,7 @@ namespace PriviZo.Mobile.iPhone.Photos
     /// <summary>
     /// The pictures as the phone's photo database lists them (Photos.sqlite, table Photo: a row each,
     /// its file under directory and filename in the phone's Media folder), in a local copy that is
-    /// written back after a change; the phone must then restart its photo service (isNeedRestar).
+    /// written back after a change; the phone must then restart its photo service (isNeedRestart).
     /// </summary>
     public partial class iPicturesSqlist
     {
