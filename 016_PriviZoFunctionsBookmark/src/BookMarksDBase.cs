@@ -9,8 +9,8 @@ namespace PriviZo.Functions.Bookmark
     public partial class BookMarksDBase : IDisposable
     {
         /// <summary>
-        /// Held open by the class for its lifetime; nothing here opens or closes it yet, so it
-        /// stays null after construction.
+        /// Held open by the class for its lifetime; nothing here opens it, so it stays null after
+        /// construction, and Dispose closes it.
         /// </summary>
         SQLiteConnection m_connDatabase;
         private string BookmarkDBPath;
