@@ -1,6 +1,5 @@
 namespace PriviZo.Functions.Photos
 {
-    using System.Runtime.CompilerServices;
     using System.Windows.Forms;
 
     public class DoubleBufferListview : ListView

@@ -4,7 +4,6 @@ namespace PriviZo.Functions.Photos
     using System.Collections.Generic;
     using System.ComponentModel;
     using System.Drawing;
-    using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
     using System.Windows.Forms;
 
@@ -45,7 +44,7 @@ namespace PriviZo.Functions.Photos
         private int rech;
         private bool isBusyReStar;
         private int mCurTopIndex;
-        private bool mIsAblumLoaded;
+        private bool mIsAlbumLoaded;
         private BackgroundWorker mBackgroundWorker;
         private System.Timers.Timer mTimer;
         private int count;
@@ -153,87 +152,73 @@ namespace PriviZo.Functions.Photos
         public Size ImageSize;
         private object imgAddOBJ;
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void SelectPrev(object sender, MouseEventArgs e)
         {
             this.PreImage();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization)]
         private void SelectNext(object sender, MouseEventArgs e)
         {
             this.NextImage();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void ImageDelete(object sender, MouseEventArgs e)
         {
             this.DeleteCurrImage();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void rotateCW(object sender, MouseEventArgs e)
         {
             this.Rotate90FlipNone();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void rotateCCW(object sender, MouseEventArgs e)
         {
             this.Rotate270FlipNone();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void OtherSave(object sender, MouseEventArgs e)
         {
             this.OtherSave();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         public void ImageFitSize(object sender, MouseEventArgs e)
         {
             this.SetRateFitSize();
             this.Invalidate();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void imgButtonExit_MouseClick(object sender, MouseEventArgs e)
         {
-            this.CLoseViewForm();
+            this.CloseViewForm();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void imgButtonZoomOut_OnMouseClick(object sender, EventArgs e)
         {
             this.ZoomOut();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void imgButtonZoomIn_OnMouseClick(object sender, EventArgs e)
         {
             this.ZoomIn();
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void lsvImageGuideView_MouseEnter(object sender, EventArgs e)
         {
             this.Cursor = Cursors.Default;
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void tBarImageOper_MouseEnter(object sender, EventArgs e)
         {
             this.Cursor = Cursors.Default;
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         protected override void OnMouseUp(MouseEventArgs e)
         {
             base.OnMouseUp(e);
             this.currMouseDown = false;
         }
 
-        [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
         private void ImageViewControl_SizeChanged(object sender, EventArgs e)
         {
             this.InitParameter();

@@ -2,7 +2,6 @@ namespace PriviZo.Functions.Photos
 {
     using PriviZo;
     using System;
-    using System.Runtime.CompilerServices;
     using System.Timers;
     using System.Windows.Forms;
 
@@ -15,7 +14,7 @@ namespace PriviZo.Functions.Photos
         /// <summary>
         /// Left empty, so an asynchronous call that ends here does nothing with its result.
         /// </summary>
-        public void AfterMutilParams(IAsyncResult result)
+        public void AfterMultiParams(IAsyncResult result)
         {
         }
     }

@@ -26,12 +26,12 @@ namespace PriviZo.Functions.Photos
         {
             // Synchronized on a static field takes only the instance lock, so separate instances
             // do not exclude one another.
-            [MethodImpl(MethodImplOptions.Synchronized | MethodImplOptions.NoOptimization)]
+            [MethodImpl(MethodImplOptions.Synchronized)]
             get
             {
                 return isFirstLoadDB;
             }
-            [MethodImpl(MethodImplOptions.Synchronized | MethodImplOptions.NoOptimization)]
+            [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
                 isFirstLoadDB = value;

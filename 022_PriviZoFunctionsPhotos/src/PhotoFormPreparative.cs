@@ -11,7 +11,7 @@ namespace PriviZo.Functions.Photos
         {
             // Synchronized locks on the instance, so reads from several threads get a consistent
             // value.
-            [MethodImpl(MethodImplOptions.Synchronized | MethodImplOptions.NoOptimization)]
+            [MethodImpl(MethodImplOptions.Synchronized)]
             get
             {
                 return this._preparing;

@@ -2,7 +2,6 @@ namespace PriviZo.Functions.Photos
 {
     using PriviZo;
     using System.ComponentModel;
-    using System.Runtime.CompilerServices;
     using System.Windows.Forms;
 
     public class SelectPhonePhoto : Form

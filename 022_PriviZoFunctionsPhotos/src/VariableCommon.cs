@@ -1,7 +1,6 @@
 namespace PriviZo.Functions.Photos
 {
     using System.ComponentModel;
-    using System.Runtime.CompilerServices;
 
     /// <summary>
     /// Process-wide copies of the viewer's image count and selected index;
@@ -23,12 +22,10 @@ namespace PriviZo.Functions.Photos
         [Description("等待浏览的ImageList列表")]
         public static int ImageIndexCount
         {
-            [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
             get
             {
                 return m_ImageIndexCount;
             }
-            [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
             set
             {
                 m_ImageIndexCount = value;
@@ -38,12 +35,10 @@ namespace PriviZo.Functions.Photos
         [Description("当前选中的Image索引")]
         public static int CurrSelImageIndex
         {
-            [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
             get
             {
                 return m_CurrSelImageIndex;
             }
-            [MethodImpl(MethodImplOptions.NoOptimization | MethodImplOptions.NoInlining)]
             set
             {
                 m_CurrSelImageIndex = value;

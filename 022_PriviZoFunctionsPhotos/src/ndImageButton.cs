@@ -1,7 +1,6 @@
 namespace PriviZo.Functions.Photos
 {
     using System.Drawing;
-    using System.Runtime.CompilerServices;
 
     /// <summary>
     /// An image button drawn by its owner rather than a real control, so it has no window handle
@@ -47,12 +46,10 @@ namespace PriviZo.Functions.Photos
 
         public int index
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_index;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_index = value;
@@ -61,12 +58,10 @@ namespace PriviZo.Functions.Photos
 
         public string Text
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_Text;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_Text = value;
@@ -75,12 +70,10 @@ namespace PriviZo.Functions.Photos
 
         public Rectangle Location
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_Location;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_Location = value;
@@ -89,12 +82,10 @@ namespace PriviZo.Functions.Photos
 
         public Image MouseDownImage
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_MouseDownImage;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_MouseDownImage = value;
@@ -103,12 +94,10 @@ namespace PriviZo.Functions.Photos
 
         public Image MouseEnterImage
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_MouseEnterImage;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_MouseEnterImage = value;
@@ -117,12 +106,10 @@ namespace PriviZo.Functions.Photos
 
         public Image ndBackImage
         {
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             get
             {
                 return this.m_ndBackImage;
             }
-            [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
             set
             {
                 this.m_ndBackImage = value;

@@ -177,7 +177,7 @@ namespace PriviZo.Functions.Photos
             this.InitParameter();
         }
 
-        private void CLoseViewForm()
+        private void CloseViewForm()
         {
             Form form = this.FindForm();
             if (form != null) form.Close();

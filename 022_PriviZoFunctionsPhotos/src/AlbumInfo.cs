@@ -6,7 +6,7 @@ namespace PriviZo.Functions.Photos
     /// Per-album display record; the sizes and shoot time are kept as already formatted text, not
     /// as numbers or dates.
     /// </summary>
-    public class AblumInfo
+    public class AlbumInfo
     {
         private ListViewGroup group;
 
