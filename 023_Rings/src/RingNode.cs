@@ -15,7 +15,7 @@ namespace PriviZo.Functions.Rings
         private string translatedName = string.Empty;      
         private string formatedName = string.Empty;
         private RingType ringType;
-        private int fileSize = new int();
+        private int fileSize;
 
         public string FileName
         {
