@@ -498,14 +498,14 @@ namespace Feedback
 			catch
 			{
 			}
-			MEMORY_INFO mEMORY_INFO = default(MEMORY_INFO);
-			FuncUtils.GetMemoryStatus(ref mEMORY_INFO);
+			MEMORY_INFO memoryInfo = default(MEMORY_INFO);
+			FuncUtils.GetMemoryStatus(ref memoryInfo);
 			// The field is read as bytes and divided three times by 1024. For example, 8589934592
 			// gives "8.00GB".
-			this.diagnoseInfo.PcTotalPhys = (mEMORY_INFO.dwTotalPhys / 1024.0 / 1024.0 / 1024.0).ToString("0.00") + "GB";
+			this.diagnoseInfo.PcTotalPhys = (memoryInfo.dwTotalPhys / 1024.0 / 1024.0 / 1024.0).ToString("0.00") + "GB";
 			// The same value is divided twice, so it is shown in MB. For example, 2147483648 gives
 			// "2048.00MB".
-			this.diagnoseInfo.PcAvailPhys = (mEMORY_INFO.dwAvailPhys / 1024.0 / 1024.0).ToString("0.00") + "MB";
+			this.diagnoseInfo.PcAvailPhys = (memoryInfo.dwAvailPhys / 1024.0 / 1024.0).ToString("0.00") + "MB";
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status2"), 40, 100);
 			this.diagnoseInfo.NdInstallVersion = this.GetNdInstallVersion();
 			this.diagnoseInfo.NdUpdateVersion = this.GetNdUpdateVersion();
@@ -514,25 +514,25 @@ namespace Feedback
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status3"), 60, 100);
 			this.BuildFileHashCode(this.diagnoseInfo);
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status4"), 90, 100);
-			string @string = Language.GetString("Message.DiagnoseInfo.head");
-			string string2 = Language.GetString("Message.DiagnoseInfo.Tail");
+			string head = Language.GetString("Message.DiagnoseInfo.head");
+			string tail = Language.GetString("Message.DiagnoseInfo.Tail");
 			// The report shown is the localized head, then DiagnoseInfo.ToString(), then the tail.
 			// It is built before any user input, so the user's description and contact details
 			// never appear in this box.
-			this.txt_diagnose.Text = @string;
+			this.txt_diagnose.Text = head;
 			this.txt_diagnose.Text += this.diagnoseInfo.ToString();
-			this.txt_diagnose.Text += string2;
+			this.txt_diagnose.Text += tail;
 			loadingForm.StatusText(Language.GetString("Message.Loading.Status5"), 100, 100);
 			// DateAndTime.Timer counts seconds since midnight (a day is added where it passes
 			// midnight). The loop keeps the finished loading window visible for about 0.2 s while
 			// still pumping messages, so the form stays responsive before it closes.
-			double num = DateAndTime.Timer;
+			double start = DateAndTime.Timer;
 			do
 			{
 				Application.DoEvents();
 				Thread.Sleep(50);
 			}
-			while ((DateAndTime.Timer - num + 86400.0) % 86400.0 <= 0.2);
+			while ((DateAndTime.Timer - start + 86400.0) % 86400.0 <= 0.2);
 			loadingForm.Close();
 		}
 
