@@ -746,11 +746,12 @@ namespace Feedback
 			if (data != null && diagnoseInfo != null && data.Rows.Count > 0)
 			{
 				DataRow dataRow = data.Rows[0];
-				diagnoseInfo.PhoneInfo = new IPhoneInfo();
-				((IPhoneInfo)diagnoseInfo.PhoneInfo).PhoneSerial = Convert.ToString(dataRow["Serial"]);
-				((IPhoneInfo)diagnoseInfo.PhoneInfo).FirmwareVersion = Convert.ToString(dataRow["Version"]);
-				((IPhoneInfo)diagnoseInfo.PhoneInfo).DaemonVersion = Convert.ToString(dataRow["Daemon"]);
-				((IPhoneInfo)diagnoseInfo.PhoneInfo).SysInfo = Convert.ToString(dataRow["sysinfo"]);
+				IPhoneInfo phoneInfo = new IPhoneInfo();
+				diagnoseInfo.PhoneInfo = phoneInfo;
+				phoneInfo.PhoneSerial = Convert.ToString(dataRow["Serial"]);
+				phoneInfo.FirmwareVersion = Convert.ToString(dataRow["Version"]);
+				phoneInfo.DaemonVersion = Convert.ToString(dataRow["Daemon"]);
+				phoneInfo.SysInfo = Convert.ToString(dataRow["sysinfo"]);
 			}
 		}
 
@@ -759,11 +760,12 @@ namespace Feedback
 			if (data != null && diagnoseInfo != null && data.Rows.Count > 0)
 			{
 				DataRow dataRow = data.Rows[0];
-				diagnoseInfo.PhoneInfo = new WmPhoneInfo();
-				((WmPhoneInfo)diagnoseInfo.PhoneInfo).PhoneSerial = Convert.ToString(dataRow["Serial"]);
-				((WmPhoneInfo)diagnoseInfo.PhoneInfo).WMVersion = Convert.ToString(dataRow["Version"]);
-				((WmPhoneInfo)diagnoseInfo.PhoneInfo).DaemonVersion = Convert.ToString(dataRow["Daemon"]);
-				((WmPhoneInfo)diagnoseInfo.PhoneInfo).Trademark = Convert.ToString(dataRow["model"]);
+				WmPhoneInfo phoneInfo = new WmPhoneInfo();
+				diagnoseInfo.PhoneInfo = phoneInfo;
+				phoneInfo.PhoneSerial = Convert.ToString(dataRow["Serial"]);
+				phoneInfo.WMVersion = Convert.ToString(dataRow["Version"]);
+				phoneInfo.DaemonVersion = Convert.ToString(dataRow["Daemon"]);
+				phoneInfo.Trademark = Convert.ToString(dataRow["model"]);
 			}
 		}
 
