@@ -1,4 +1,4 @@
-#region Using Statements
+#region Using Statements in ImOrExportEventArgs
 
 using System;
 
