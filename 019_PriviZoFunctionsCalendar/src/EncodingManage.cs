@@ -30,6 +30,7 @@ namespace PriviZo.Functions.Calendar
         public static string Decode(string value, string[] parameters)
         {
             if (value == null || !QuotedPrintable(parameters)) return value;
+            Encoding charset = Charset(parameters);
             List<byte> bytes = new List<byte>();
             for (int i = 0; i < value.Length; i++)
             {
@@ -38,9 +39,9 @@ namespace PriviZo.Functions.Calendar
                     bytes.Add(Convert.ToByte(value.Substring(i + 1, 2), 16));
                     i += 2;
                 }
-                else bytes.AddRange(Charset(parameters).GetBytes(value[i].ToString()));
+                else bytes.AddRange(charset.GetBytes(value[i].ToString()));
             }
-            return Charset(parameters).GetString(bytes.ToArray());
+            return charset.GetString(bytes.ToArray());
         }
 
         /// <summary>The text as the value is written: quoted-printable where the parameters say so.</summary>
